@@ -61,9 +61,9 @@ Public Class config
                     ' name containing "To:" passes True.
                     If childnode.Attributes.Item("mcast") Is Nothing Then
                         If chd.sourcename.Contains("To:") Then
-                            chd.mcast = ToLivewireAddress(chd.sourceaddress, True).ToString
+                            chd.mcast = Common.ToLivewireAddress(chd.sourceaddress, True).ToString
                         Else
-                            chd.mcast = ToLivewireAddress(chd.sourceaddress, False).ToString
+                            chd.mcast = Common.ToLivewireAddress(chd.sourceaddress, False).ToString
                         End If
                     Else
                         chd.mcast = childnode.Attributes.Item("mcast").Value

@@ -121,7 +121,7 @@ Partial Public Class RemotePlay
         settings.Show()
     End Sub
 
-    Private Sub RemotePlay_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub RemotePlay_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         config.ExportNodes(Me.TreeView2, Me, "")
 
 

@@ -13,7 +13,7 @@ Partial Public Class RemotePlay
     Inherits System.Windows.Forms.Form
 
     Private allowNodeToExpandOrCollapse As Boolean
-    Private copycut As List(Of DeviceNode)
+    Private copycut As New List(Of DeviceNode)
     Public clientSocket As Socket
     Public tcp_client As TcpAsyncvb
     Private volumeProvider As VolumeWaveProvider16
@@ -25,6 +25,30 @@ Partial Public Class RemotePlay
     <System.Runtime.InteropServices.DllImport("user32.dll", EntryPoint:="SendMessage")>
     Public Shared Function SendMessage(ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
     End Function
+
+    <System.Runtime.InteropServices.DllImport("user32.dll")>
+    Public Shared Function ReleaseCapture() As Boolean
+    End Function
+
+    Public Const WM_NCLBUTTONDOWN As Integer = &HA1
+    Public Const HTBOTTOMRIGHT As Integer = 17
+    Private _waveOut As WaveOut
+    Private _playBuffer As BufferedWaveProvider
+    Private rawSrc1 As BufferedWaveProvider
+    Private sampleChannel As SampleProviders.SampleChannel
+    Private postVolumeMeter As SampleProviders.MeteringSampleProvider
+    Private udpListener As UdpClient
+    Private endPoint As System.Net.IPEndPoint
+    Private _decoder As FragLabs.Audio.Codecs.OpusDecoder
+    Private connected As Boolean
+    Private UDP As Threading.Thread
+    Private TcpClient As Threading.Thread
+    Private clientobject As ClientServerObject
+    Private _bytesReceived As ULong
+    Private _startTime As DateTime
+    Private packetcount As Integer
+    Private ServerSourceCount As String
+    Private formheigt As Integer
 
     Friend WithEvents minimizebox1 As System.Windows.Forms.PictureBox
     Friend WithEvents closebox As System.Windows.Forms.PictureBox
@@ -54,7 +78,7 @@ Partial Public Class RemotePlay
     Friend WithEvents tosource As System.Windows.Forms.RadioButton
     Friend WithEvents TrackBar1 As gTrackBar.gTrackBar
 
-    Private Sub RemotePlay_Resize(sender As Object, e As EventArgs)
+    Private Sub RemotePlay_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         ' Both icons are offset from the right edge, close at 48 px and minimize at 80 px, so
         ' minimize sits 32 px left of close.
         minimizebox1.Location = New System.Drawing.Point(Me.Width - ICON_CHANGE_MINIMIZE, 4)
@@ -218,7 +242,7 @@ Partial Public Class RemotePlay
     ''' click stays stored. The caption set below is what tells GetServerSourcesMenuItem_Click which
     ''' case applies.
     ''' </summary>
-    Private Sub TreeView1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub TreeView1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles TreeView1.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then ' Right Click
             ' Puts node right on where mouse is
             If TreeView1.GetNodeAt(e.X, e.Y) Is Nothing Then

@@ -13,9 +13,9 @@ Namespace RemotePlaySpace
 Partial Public Class RemotePlay
 Inherits Form
 
-    Public WithEvents PlayBackState As StreamingPlayBackState
+    Public WithEvents PlayBackState As New StreamingPlayBackState
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Cross-thread access to controls throws while this is True, which is why every UI helper
         ' below marshals through Invoke or BeginInvoke when called from the network or audio
@@ -631,7 +631,6 @@ Inherits Form
         WaveformPainter3.AddMax(e.MaxSampleValues(1))
 
     End Sub
-    Public Delegate Sub UpdateColor_delegate(contol As Object, color As Color, text_ As String)
 
 
     Public Sub UpdateColor(contol As Object, color As Color, text_ As String)

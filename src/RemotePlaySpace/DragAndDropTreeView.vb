@@ -1,0 +1,161 @@
+Namespace RemotePlaySpace
+''' <summary>
+''' TreeView with Ctrl-click multi-selection. Dragging a node drags the selected nodes as a
+''' List(Of DeviceNode); with AllowDrop set, such a list dropped on one of its nodes is copied there
+''' from another tree, or moved there within this one.
+''' </summary>
+Public Class DragAndDropTreeView
+    Inherits TreeView
+
+    Private ReadOnly _selectedNodes As New List(Of TreeNode)
+    ''' <summary>
+    ''' A plain press on a node of the selection keeps the selection so that it can be dragged; the
+    ''' release narrows it to that node when no drag started.
+    ''' </summary>
+    Private _pressedNode As TreeNode
+
+    ''' <summary>
+    ''' The selected nodes in the order they were picked. Removing nodes from the tree does not
+    ''' change this list, so callers may index it while removing its nodes.
+    ''' </summary>
+    Public ReadOnly Property SelectedNodes As List(Of TreeNode)
+        Get
+            Return _selectedNodes
+        End Get
+    End Property
+
+    Private Sub SelectOnly(ByVal node As TreeNode)
+        _selectedNodes.Clear()
+        _selectedNodes.Add(node)
+        ShowSelection(Nodes)
+    End Sub
+
+    ''' <summary>
+    ''' Colours every node by whether it is selected. The whole tree is walked because a clone of a
+    ''' selected node carries its colours.
+    ''' </summary>
+    Private Sub ShowSelection(ByVal list As TreeNodeCollection)
+        For Each node As TreeNode In list
+            Dim back As Color = Color.Empty
+            Dim fore As Color = Color.Empty
+            If _selectedNodes.Contains(node) Then
+                back = SystemColors.Highlight
+                fore = SystemColors.HighlightText
+            End If
+            If node.BackColor <> back Then node.BackColor = back
+            If node.ForeColor <> fore Then node.ForeColor = fore
+            ShowSelection(node.Nodes)
+        Next
+    End Sub
+
+    Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        Dim info As TreeViewHitTestInfo = HitTest(e.X, e.Y)
+        ' A press on the plus/minus sign only expands or collapses.
+        If info.Node IsNot Nothing AndAlso info.Location <> TreeViewHitTestLocations.PlusMinus Then
+            If e.Button = MouseButtons.Left AndAlso (ModifierKeys And Keys.Control) = Keys.Control Then
+                If _selectedNodes.Contains(info.Node) Then
+                    _selectedNodes.Remove(info.Node)
+                Else
+                    _selectedNodes.Add(info.Node)
+                End If
+                ShowSelection(Nodes)
+            ElseIf _selectedNodes.Contains(info.Node) Then
+                ' A right press keeps the selection for the context menu.
+                If e.Button = MouseButtons.Left Then _pressedNode = info.Node
+            Else
+                SelectOnly(info.Node)
+            End If
+        End If
+        MyBase.OnMouseDown(e)
+    End Sub
+
+    Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+        If _pressedNode IsNot Nothing Then
+            SelectOnly(_pressedNode)
+            _pressedNode = Nothing
+        End If
+        MyBase.OnMouseUp(e)
+    End Sub
+
+    Protected Overrides Sub OnAfterSelect(ByVal e As TreeViewEventArgs)
+        ' Moving with the keys selects the node moved to, as a plain click does.
+        If e.Action = TreeViewAction.ByKeyboard AndAlso e.Node IsNot Nothing Then SelectOnly(e.Node)
+        MyBase.OnAfterSelect(e)
+    End Sub
+
+    Protected Overrides Sub OnItemDrag(ByVal e As ItemDragEventArgs)
+        MyBase.OnItemDrag(e)
+        Dim dragged As DeviceNode = TryCast(e.Item, DeviceNode)
+        If e.Button <> MouseButtons.Left OrElse dragged Is Nothing Then Return
+        _pressedNode = Nothing
+        If Not _selectedNodes.Contains(dragged) Then SelectOnly(dragged)
+        ' The node under the pointer goes first: drop targets that take one source use the first.
+        Dim list As New List(Of DeviceNode) From {dragged}
+        For Each node As TreeNode In _selectedNodes
+            Dim selected As DeviceNode = TryCast(node, DeviceNode)
+            If selected IsNot Nothing AndAlso selected IsNot dragged AndAlso selected.TreeView Is Me Then list.Add(selected)
+        Next
+        DoDragDrop(list, DragDropEffects.Copy Or DragDropEffects.Move)
+    End Sub
+
+    Protected Overrides Sub OnDragEnter(ByVal e As DragEventArgs)
+        e.Effect = DropEffect(e, DropTarget(e))
+        MyBase.OnDragEnter(e)
+    End Sub
+
+    Protected Overrides Sub OnDragOver(ByVal e As DragEventArgs)
+        e.Effect = DropEffect(e, DropTarget(e))
+        MyBase.OnDragOver(e)
+    End Sub
+
+    Protected Overrides Sub OnDragDrop(ByVal e As DragEventArgs)
+        Dim target As TreeNode = DropTarget(e)
+        Dim effect As DragDropEffects = DropEffect(e, target)
+        If effect <> DragDropEffects.None Then
+            Dim list As List(Of DeviceNode) = DirectCast(e.Data.GetData(GetType(List(Of DeviceNode))), List(Of DeviceNode))
+            For Each node As DeviceNode In list
+                ' A node whose ancestor is dragged as well goes along with that ancestor.
+                If Not list.Exists(Function(other) other IsNot node AndAlso IsWithin(node, other)) Then
+                    If effect = DragDropEffects.Move Then
+                        node.Remove()
+                        target.Nodes.Add(node)
+                    Else
+                        target.Nodes.Add(DirectCast(node.Clone(), DeviceNode))
+                    End If
+                End If
+            Next
+            target.Expand()
+            ShowSelection(Nodes)
+        End If
+        MyBase.OnDragDrop(e)
+    End Sub
+
+    Private Function DropTarget(ByVal e As DragEventArgs) As TreeNode
+        Return GetNodeAt(PointToClient(New Point(e.X, e.Y)))
+    End Function
+
+    ''' <summary>
+    ''' Copy for nodes of another tree, Move for nodes of this one; None when not over a node, when
+    ''' the data is no node list, or when the target is one of the nodes or below one of them.
+    ''' </summary>
+    Private Function DropEffect(ByVal e As DragEventArgs, ByVal target As TreeNode) As DragDropEffects
+        If target Is Nothing OrElse Not e.Data.GetDataPresent(GetType(List(Of DeviceNode))) Then Return DragDropEffects.None
+        Dim list As List(Of DeviceNode) = TryCast(e.Data.GetData(GetType(List(Of DeviceNode))), List(Of DeviceNode))
+        If list Is Nothing OrElse list.Count = 0 Then Return DragDropEffects.None
+        If list(0).TreeView IsNot Me Then Return DragDropEffects.Copy
+        If list.Exists(Function(node) IsWithin(target, node)) Then Return DragDropEffects.None
+        Return DragDropEffects.Move
+    End Function
+
+    ''' <summary>
+    ''' True when node is ancestor itself or lies below it.
+    ''' </summary>
+    Private Shared Function IsWithin(ByVal node As TreeNode, ByVal ancestor As TreeNode) As Boolean
+        While node IsNot Nothing
+            If node Is ancestor Then Return True
+            node = node.Parent
+        End While
+        Return False
+    End Function
+End Class
+End Namespace
