@@ -24,28 +24,34 @@ Public Class DragAndDropTreeView
         End Get
     End Property
 
+    Public Sub New()
+        ' The text of every node is painted in OnDrawNode, so the nodes of the list show as
+        ' selected and the tree's own single selection adds no highlight of its own.
+        DrawMode = TreeViewDrawMode.OwnerDrawText
+    End Sub
+
     Private Sub SelectOnly(ByVal node As TreeNode)
         _selectedNodes.Clear()
         _selectedNodes.Add(node)
-        ShowSelection(Nodes)
+        Invalidate()
     End Sub
 
-    ''' <summary>
-    ''' Colours every node by whether it is selected. The whole tree is walked because a clone of a
-    ''' selected node carries its colours.
-    ''' </summary>
-    Private Sub ShowSelection(ByVal list As TreeNodeCollection)
-        For Each node As TreeNode In list
-            Dim back As Color = Color.Empty
-            Dim fore As Color = Color.Empty
-            If _selectedNodes.Contains(node) Then
+    Protected Overrides Sub OnDrawNode(ByVal e As DrawTreeNodeEventArgs)
+        If e.Bounds.IsEmpty Then
+            e.DrawDefault = True
+        Else
+            Dim back As Color = If(e.Node.BackColor.IsEmpty, BackColor, e.Node.BackColor)
+            Dim fore As Color = If(e.Node.ForeColor.IsEmpty, ForeColor, e.Node.ForeColor)
+            If _selectedNodes.Contains(e.Node) Then
                 back = SystemColors.Highlight
                 fore = SystemColors.HighlightText
             End If
-            If node.BackColor <> back Then node.BackColor = back
-            If node.ForeColor <> fore Then node.ForeColor = fore
-            ShowSelection(node.Nodes)
-        Next
+            Using brush As New SolidBrush(back)
+                e.Graphics.FillRectangle(brush, e.Bounds)
+            End Using
+            TextRenderer.DrawText(e.Graphics, e.Node.Text, If(e.Node.NodeFont, Font), e.Bounds, fore, TextFormatFlags.VerticalCenter Or TextFormatFlags.NoPrefix)
+        End If
+        MyBase.OnDrawNode(e)
     End Sub
 
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
@@ -58,7 +64,7 @@ Public Class DragAndDropTreeView
                 Else
                     _selectedNodes.Add(info.Node)
                 End If
-                ShowSelection(Nodes)
+                Invalidate()
             ElseIf _selectedNodes.Contains(info.Node) Then
                 ' A right press keeps the selection for the context menu.
                 If e.Button = MouseButtons.Left Then _pressedNode = info.Node
@@ -125,7 +131,6 @@ Public Class DragAndDropTreeView
                 End If
             Next
             target.Expand()
-            ShowSelection(Nodes)
         End If
         MyBase.OnDragDrop(e)
     End Sub

@@ -406,7 +406,11 @@ Partial Public Class RemotePlay
             End If
         End If
     End Sub
-    Private Sub server_ip_KeyDown(sender As Object, e As KeyEventArgs) Handles server_ip.KeyDown
+    ''' <summary>
+    ''' Mono's drop-down takes Enter as a dialog key and raises no KeyDown for it, so the key is
+    ''' read on KeyUp.
+    ''' </summary>
+    Private Sub server_ip_KeyDown(sender As Object, e As KeyEventArgs) Handles server_ip.KeyUp
         If e.KeyValue = Keys.Enter Then
             pressplay2(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 0)
             ' Hiding the owner closes the connect dropdown once a connection is requested.

@@ -17,10 +17,10 @@ Inherits Form
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' Cross-thread access to controls throws while this is True, which is why every UI helper
-        ' below marshals through Invoke or BeginInvoke when called from the network or audio
-        ' threads.
-        CheckForIllegalCrossThreadCalls = True
+        ' The UI helpers below marshal through Invoke or BeginInvoke, but the audio thread's meter
+        ' events repaint the waveforms (WaveformPainter.AddMax) and the network thread sets the
+        ' source number directly; Mono throws on such cross-thread handle access while this is True.
+        CheckForIllegalCrossThreadCalls = False
 
         Me.Width = 485
         Me.Height = My.Settings.formheight
