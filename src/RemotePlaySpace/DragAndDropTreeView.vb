@@ -83,10 +83,13 @@ Public Class DragAndDropTreeView
         MyBase.OnMouseUp(e)
     End Sub
 
-    Protected Overrides Sub OnAfterSelect(ByVal e As TreeViewEventArgs)
+    Protected Overrides Sub OnKeyUp(ByVal e As KeyEventArgs)
         ' Moving with the keys selects the node moved to, as a plain click does.
-        If e.Action = TreeViewAction.ByKeyboard AndAlso e.Node IsNot Nothing Then SelectOnly(e.Node)
-        MyBase.OnAfterSelect(e)
+        Select Case e.KeyCode
+            Case Keys.Up, Keys.Down, Keys.Left, Keys.Right, Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown
+                If SelectedNode IsNot Nothing AndAlso Not _selectedNodes.Contains(SelectedNode) Then SelectOnly(SelectedNode)
+        End Select
+        MyBase.OnKeyUp(e)
     End Sub
 
     Protected Overrides Sub OnItemDrag(ByVal e As ItemDragEventArgs)

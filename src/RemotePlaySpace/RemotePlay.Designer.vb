@@ -454,8 +454,7 @@ Partial Class RemotePlay
         'source_name
         '
         Me.source_name.Font = New System.Drawing.Font("Segoe UI", 10.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.source_name.Text = "source_name"
-        Me.source_name.Visible = False
+        Me.source_name.Text = ""
         Me.source_name.Location = New System.Drawing.Point(12, 46)
         Me.source_name.Name = "source_name"
         Me.source_name.Size = New System.Drawing.Size(455, 20)
