@@ -17,7 +17,7 @@ Public Class AboutBox1
         descriptiontext.Text = My.Application.Info.Description
     End Sub
 
-    Private Sub okbutton_Click(sender As Object, e As EventArgs) Handles okbtn.Click
+    Private Sub okbtn_Click(sender As Object, e As EventArgs) Handles okbtn.Click
         Me.Close()
     End Sub
 End Class

@@ -10,14 +10,14 @@ Public Class decodersettings
         fec.Checked = My.Settings.fec
     End Sub
 
-    Private Sub savebutton_Click(sender As Object, e As EventArgs) Handles savebtn.Click
+    Private Sub savebtn_Click(sender As Object, e As EventArgs) Handles savebtn.Click
         My.Settings.bitrate = CInt(bitrate.Value)
         My.Settings.fec = fec.Checked
         My.Settings.Save()
         Me.Close()
     End Sub
 
-    Private Sub cancelbutton_Click(sender As Object, e As EventArgs) Handles cancelbtn.Click
+    Private Sub cancelbtn_Click(sender As Object, e As EventArgs) Handles cancelbtn.Click
         Me.Close()
     End Sub
 End Class

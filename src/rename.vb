@@ -30,13 +30,13 @@ Public Class rename
         End If
     End Sub
 
-    Private Sub okbutton_Click(sender As Object, e As EventArgs) Handles okbtn.Click
+    Private Sub okbtn_Click(sender As Object, e As EventArgs) Handles okbtn.Click
         PresetName = nametext.Text
         PresetSource = CInt(sourcebox.Value).ToString
         DialogResult = DialogResult.OK
     End Sub
 
-    Private Sub cancelbutton_Click(sender As Object, e As EventArgs) Handles cancelbtn.Click
+    Private Sub cancelbtn_Click(sender As Object, e As EventArgs) Handles cancelbtn.Click
         DialogResult = DialogResult.Cancel
     End Sub
 End Class

@@ -23,7 +23,7 @@ Public Class settings
         requireminbuffer.Checked = My.Settings.requireminbuffer
     End Sub
 
-    Private Sub savebutton_Click(sender As Object, e As EventArgs) Handles savebtn.Click
+    Private Sub savebtn_Click(sender As Object, e As EventArgs) Handles savebtn.Click
         My.Settings.udpportrx = CInt(udpport.Value).ToString
         My.Settings.controlserverport = CInt(controlport.Value)
         If waveoutcombo.SelectedIndex >= 0 Then
@@ -35,7 +35,7 @@ Public Class settings
         Me.Close()
     End Sub
 
-    Private Sub cancelbutton_Click(sender As Object, e As EventArgs) Handles cancelbtn.Click
+    Private Sub cancelbtn_Click(sender As Object, e As EventArgs) Handles cancelbtn.Click
         Me.Close()
     End Sub
 End Class

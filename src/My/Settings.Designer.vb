@@ -154,9 +154,9 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("9001")>  _
-        Public Property udpportrx() As String
+        Public Property udpportrx() As Integer
             Get
-                Return CType(Me("udpportrx"),String)
+                Return CType(Me("udpportrx"),Integer)
             End Get
             Set
                 Me("udpportrx") = value

@@ -156,7 +156,7 @@ Public Class DragAndDropTreeView
     End Function
 
     ''' <summary>
-    ''' True when node is ancestor itself or lies below it.
+    ''' True when node is ancestor or lies below it.
     ''' </summary>
     Private Shared Function IsWithin(ByVal node As TreeNode, ByVal ancestor As TreeNode) As Boolean
         While node IsNot Nothing
