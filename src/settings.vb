@@ -6,9 +6,8 @@ Public Class settings
     Inherits Form
 
     Private Sub settings_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim port As Integer
-        If Integer.TryParse(My.Settings.udpportrx, port) AndAlso port >= udpport.Minimum AndAlso port <= udpport.Maximum Then
-            udpport.Value = port
+        If My.Settings.udpportrx >= udpport.Minimum AndAlso My.Settings.udpportrx <= udpport.Maximum Then
+            udpport.Value = My.Settings.udpportrx
         End If
         If My.Settings.controlserverport >= controlport.Minimum AndAlso My.Settings.controlserverport <= controlport.Maximum Then
             controlport.Value = My.Settings.controlserverport
@@ -24,7 +23,7 @@ Public Class settings
     End Sub
 
     Private Sub savebtn_Click(sender As Object, e As EventArgs) Handles savebtn.Click
-        My.Settings.udpportrx = CInt(udpport.Value).ToString
+        My.Settings.udpportrx = CInt(udpport.Value)
         My.Settings.controlserverport = CInt(controlport.Value)
         If waveoutcombo.SelectedIndex >= 0 Then
             My.Settings.waveoutdevice = waveoutcombo.SelectedIndex

@@ -111,7 +111,8 @@ Partial Public Class RemotePlay
                 ' A clone is stored before the node is removed, so Paste inserts the copy and not
                 ' the removed node.
                 copycut.Add(TreeView2.SelectedNodes(i).Clone)
-                TreeView2.Nodes.Remove(TreeView2.SelectedNodes(i))
+                ' Mono's TreeView2.Nodes.Remove drops only top-level nodes, so the node removes itself.
+                TreeView2.SelectedNodes(i).Remove()
             End If
         Next
 
@@ -153,7 +154,7 @@ Partial Public Class RemotePlay
             If MessageBox.Show("Are you sure you want to delete selected nodes?", "Are You Sure?", MessageBoxButtons.YesNoCancel) = Windows.Forms.DialogResult.Yes Then
                 For i As Integer = 0 To TreeView2.SelectedNodes.Count - 1
                     If TryCast(TreeView2.SelectedNodes(i), DeviceNode).Parent IsNot Nothing Then
-                        TreeView2.Nodes.Remove(TreeView2.SelectedNodes(i))
+                        TreeView2.SelectedNodes(i).Remove()
                     End If
                 Next
             End If
@@ -161,7 +162,7 @@ Partial Public Class RemotePlay
             If MessageBox.Show("Are you sure you want to delete selected node?", "Are You Sure?", MessageBoxButtons.YesNoCancel) = Windows.Forms.DialogResult.Yes Then
                 For i As Integer = 0 To TreeView2.SelectedNodes.Count - 1
                     If TryCast(TreeView2.SelectedNodes(i), DeviceNode).Parent IsNot Nothing Then
-                        TreeView2.Nodes.Remove(TreeView2.SelectedNodes(i))
+                        TreeView2.SelectedNodes(i).Remove()
                     End If
                 Next
             End If

@@ -97,6 +97,12 @@ Class DeviceNode
     Public siteaddress As String
     Public termid As String
     Public mcast As String
+    ''' <summary>
+    ''' TreeNode.Clone makes the copy through a constructor without parameters.
+    ''' </summary>
+    Public Sub New()
+    End Sub
+
     Public Sub New(Optional ByVal text As String = "")
         ' Passing Nothing keeps TreeNode's default text instead of assigning Nothing.
         If (text IsNot Nothing) Then

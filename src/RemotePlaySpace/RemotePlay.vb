@@ -238,7 +238,8 @@ Inherits Form
                 Dim topleveldevice As DeviceNode = New DeviceNode With {
                     .Name = term.HardwareID,
                     .Text = term.Name,
-                    .deviceaddress = term.Address
+                    .deviceaddress = term.Address,
+                    .termid = term.HardwareID
                 }
                 TreeView1.Nodes.Add(topleveldevice)
                 For i = 0 To term.sources.Count - 1
