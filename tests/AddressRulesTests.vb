@@ -1,5 +1,6 @@
 Imports RemotePlayClient
 
+''' <summary>The Livewire number and address rules the play, tree and preset jobs rest on.</summary>
 Public Class AddressRulesTests
 
     <Fact>
@@ -9,6 +10,24 @@ Public Class AddressRulesTests
         Assert.Equal("1234", Common.get_livewirenumber("239.192.4.210"))
         Assert.Equal("1234", Utils.get_livewirenumber("""239.193.4.210"""))
         Assert.Equal("0", Utils.get_livewirenumber("255.255.255.255"))
+        Assert.Equal("", Utils.get_livewirenumber(""))
+    End Sub
+
+    <Fact>
+    Public Sub TypedChannelsBecomeAddressesByDirection()
+        Assert.Equal("239.192.4.210", Utils.livewire_to_multicast("1234", "From Source"))
+        Assert.Equal("239.193.0.7", Utils.livewire_to_multicast("ch 7", "To Source"))
+        Assert.Equal("255.255.255.255", Utils.livewire_to_multicast("0", "From Source"))
+        Assert.Equal("", Utils.livewire_to_multicast("none", "From Source"))
+        Assert.Equal("", Utils.livewire_to_multicast("12", "Sideways"))
+    End Sub
+
+    <Fact>
+    Public Sub StreamTypeAndDirectionLabels()
+        Assert.Equal("Live", Utils.getStreamType("1"))
+        Assert.Equal("Standard", Utils.getStreamType("0"))
+        Assert.Equal("TO :", Utils.get_backfeed("239.193.0.1"))
+        Assert.Equal("", Utils.get_backfeed("239.192.0.1"))
     End Sub
 
 End Class

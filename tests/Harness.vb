@@ -78,7 +78,7 @@ Public Module Harness
 
     ''' <summary>Raises a control's event through its protected On... method.</summary>
     Public Sub Raise(control As Control, method As String, args As EventArgs)
-        GetType(Control).GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(control, {args})
+        control.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(control, {args})
     End Sub
 
 End Module

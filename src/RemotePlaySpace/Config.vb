@@ -31,10 +31,10 @@ Public Class config
                 ' "+" binds tighter than "&", so a.ToString + 1 is added as a number: a = 0 gives
                 ' "Button1". The buttons are looked up inside the form's fifth control.
                 Dim pb As PresetButton = form.Controls(4).Controls("Button" & a.ToString + 1)
-                pb.Text = CStr(nl(a).Attributes.Item("text").Value)
-                pb.sourcename = CStr(nl(a).Attributes.Item("sourcename").Value)
-                pb.mcast = CStr(nl(a).Attributes.Item("mcast").Value)
-                pb.SiteAddress = CStr(nl(a).Attributes.Item("site").Value)
+                pb.Text = CStr(nl(a).Attributes.ItemOf("text").Value)
+                pb.sourcename = CStr(nl(a).Attributes.ItemOf("sourcename").Value)
+                pb.mcast = CStr(nl(a).Attributes.ItemOf("mcast").Value)
+                pb.SiteAddress = CStr(nl(a).Attributes.ItemOf("site").Value)
             Next
         Catch ex As Exception
         End Try
@@ -45,28 +45,28 @@ Public Class config
     ''' must be present, and iconindex must convert to an integer.
     ''' </summary>
     Public Shared Function ImportChildNodes(ByVal tv As TreeView, ByVal childnode As XmlNode)
-        Dim chd As New DeviceNode With {.Text = childnode.Attributes.Item("text").Value, .ImageIndex = childnode.Attributes.Item("iconindex").Value, .SelectedImageIndex = childnode.Attributes.Item("iconindex").Value}
+        Dim chd As New DeviceNode With {.Text = childnode.Attributes.ItemOf("text").Value, .ImageIndex = childnode.Attributes.ItemOf("iconindex").Value, .SelectedImageIndex = childnode.Attributes.ItemOf("iconindex").Value}
         ' Only elements with more than text and iconindex get source fields. Exported elements
         ' always carry seven attributes.
         If childnode.Attributes.Count > 2 Then
             ' A missing attribute throws here. Fields already set keep their values, and the node
             ' is still added.
             Try
-                chd.sourceaddress = childnode.Attributes.Item("sourceaddress").Value.ToString
-                chd.sourcename = childnode.Attributes.Item("sourcename").Value.ToString
-                chd.siteaddress = childnode.Attributes.Item("site").Value.ToString
-                chd.termid = childnode.Attributes.Item("termid").Value.ToString
+                chd.sourceaddress = childnode.Attributes.ItemOf("sourceaddress").Value.ToString
+                chd.sourcename = childnode.Attributes.ItemOf("sourcename").Value.ToString
+                chd.siteaddress = childnode.Attributes.ItemOf("site").Value.ToString
+                chd.termid = childnode.Attributes.ItemOf("termid").Value.ToString
                 If chd.sourceaddress <> "" And chd.sourcename <> "" Then
                     ' Without a stored mcast, the value is derived from sourceaddress. A source
                     ' name containing "To:" passes True.
-                    If childnode.Attributes.Item("mcast") Is Nothing Then
+                    If childnode.Attributes.ItemOf("mcast") Is Nothing Then
                         If chd.sourcename.Contains("To:") Then
                             chd.mcast = Common.ToLivewireAddress(chd.sourceaddress, True).ToString
                         Else
                             chd.mcast = Common.ToLivewireAddress(chd.sourceaddress, False).ToString
                         End If
                     Else
-                        chd.mcast = childnode.Attributes.Item("mcast").Value
+                        chd.mcast = childnode.Attributes.ItemOf("mcast").Value
                     End If
                 End If
 

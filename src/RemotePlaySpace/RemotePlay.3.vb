@@ -583,6 +583,9 @@ Partial Public Class RemotePlay
     <System.Diagnostics.DebuggerNonUserCode()>
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
+            ' Mono disposes no submenu items with the form, and the connect box's finalizer would
+            ' then touch the closed display at exit.
+            If disposing Then server_ip.Dispose()
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If

@@ -855,12 +855,14 @@ Partial Class RemotePlay
         '
         Me.ToolStripMenuItem5.Name = "ToolStripMenuItem5"
         Me.ToolStripMenuItem5.Size = New System.Drawing.Size(177, 6)
+        Me.ToolStripMenuItem5.Visible = False
         '
         'LaunchBrowserToolStripMenuItem
         '
         Me.LaunchBrowserToolStripMenuItem.Name = "LaunchBrowserToolStripMenuItem"
         Me.LaunchBrowserToolStripMenuItem.Size = New System.Drawing.Size(180, 22)
         Me.LaunchBrowserToolStripMenuItem.Text = "Launch Browser"
+        Me.LaunchBrowserToolStripMenuItem.Visible = False
         '
         'minimizebox1
         '

@@ -1,0 +1,149 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports NAudio.Wave
+Imports RemotePlayClient
+Imports RemotePlayClient.RemotePlaySpace
+
+''' <summary>
+''' Connect, play, stop and the options that reach the server, through the main form against a
+''' loopback listener of the tests' own.
+''' </summary>
+Public Class PlaybackTests
+
+    Private Shared Function FreeUdpPort() As Integer
+        Using probe As New UdpClient(New IPEndPoint(IPAddress.Loopback, 0))
+            Return CType(probe.Client.LocalEndPoint, IPEndPoint).Port
+        End Using
+    End Function
+
+    ''' <summary>Points the client at the listener through Options > Audio Receive.</summary>
+    Private Shared Function UseServer(server As FakeServer) As Integer
+        Dim udpPort = FreeUdpPort()
+        Dim dialog As New settings()
+        dialog.Show()
+        dialog.controlport.Value = server.Port
+        dialog.udpport.Value = udpPort
+        dialog.requireminbuffer.Checked = False
+        dialog.savebtn.PerformClick()
+        Return udpPort
+    End Function
+
+    ''' <summary>Types a server and a source number and presses the button beside the number.</summary>
+    Private Shared Sub Play(form As RemotePlay, server As FakeServer, source As Integer)
+        form.server_ip.Text = "127.0.0.1"
+        form.livewiresourcenumber.Value = source
+        form.PresetButton1.PerformClick()
+        Assert.True(Pump(Function() server.Lines.Any(Function(l) l.Contains("<LW>")), 5000), String.Join("|", server.Lines))
+    End Sub
+
+    <Fact>
+    Public Sub ConnectSendsTheSetupLinesThenTheSource()
+        Using server As New FakeServer()
+            Dim udpPort = UseServer(server)
+            Dim form = OpenMainForm()
+            Try
+                Play(form, server, 101)
+                Dim lines = server.Lines
+                Assert.Equal("<CMD><ENCODER><MODE>1</MODE><PORT>" & udpPort & "</PORT></ENCODER></CMD>", lines(0))
+                Assert.StartsWith("<CMD><BITRATE>", lines(1))
+                Assert.StartsWith("<CMD><FEC>", lines(2))
+                Assert.StartsWith("<CMD><USER>", lines(3))
+                Assert.Contains("<CMD><LW>239.192.0.101</LW></CMD>", lines)
+                Assert.True(Pump(Function() form.connect_status.Text = "Connected"))
+                Assert.Equal("127.0.0.1", form.serverlist1.Text)
+            Finally
+                CloseMainForm(form)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ServerStateLinesFillTheServerTree()
+        Using server As New FakeServer()
+            UseServer(server)
+            Dim form = OpenMainForm()
+            Try
+                Play(form, server, 1)
+                server.Send("<STATE><CREATE><TERMID>1001</TERMID><TERMNAME>Studio A</TERMNAME><TERMADDR>localhost</TERMADDR><SRCNAME>PGM</SRCNAME><SRCADDR>239.192.0.101</SRCADDR><RTPP>1</RTPP></CREATE></STATE>")
+                server.Send("<STATE><CREATE><TERMID>1001</TERMID><TERMNAME>Studio A</TERMNAME><TERMADDR>localhost</TERMADDR><SRCNAME>Mic</SRCNAME><SRCADDR>239.192.0.102</SRCADDR><RTPP>0</RTPP></CREATE></STATE>")
+                server.Send("<STATE><LW><NAME>PGM</NAME></LW></STATE>")
+                Assert.True(Pump(Function() form.TreeView1.Nodes.Count = 1 AndAlso form.TreeView1.Nodes(0).Nodes.Count = 2))
+                Dim device = CType(form.TreeView1.Nodes(0), DeviceNode)
+                Assert.Equal("Studio A", device.Text)
+                Assert.Equal("1001", device.termid)
+                Dim channel = CType(device.Nodes(1), DeviceNode)
+                Assert.Equal("Mic", channel.Text)
+                Assert.Equal({"Source", "Stream"}, channel.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+                Assert.Equal("Standard", channel.Nodes(1).Nodes(0).Text)
+                Assert.Equal("239.192.0.102", channel.mcast)
+                Assert.Equal("127.0.0.1", channel.siteaddress)
+                Assert.True(Pump(Function() form.source_name.Text = "PGM" AndAlso form.source_name.Visible))
+            Finally
+                CloseMainForm(form)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OpusPacketsReachThePlayBufferAndStopDisconnects()
+        Using server As New FakeServer()
+            Dim udpPort = UseServer(server)
+            Dim form = OpenMainForm()
+            Try
+                Play(form, server, 101)
+                Dim buffered = Function()
+                                   FakeServer.SendTone(udpPort)
+                                   Dim buffer = TryCast(GetField(form, "_playBuffer"), BufferedWaveProvider)
+                                   Return buffer IsNot Nothing AndAlso buffer.BufferedBytes > 0
+                               End Function
+                Assert.True(Pump(buffered, 5000))
+                Assert.True(Pump(Function() form.ToolStripStatusLabel1.Text = "Playing"))
+                ' The slider is decibels below its top: 20 steps down is a tenth of the amplitude.
+                form.TrackBar1.Value = form.TrackBar1.MaxValue - 20
+                Assert.Equal(0.1F, CType(GetField(form, "volumeProvider"), VolumeWaveProvider16).Volume, 3)
+
+                Raise(form.stopbuttonlabel, "OnClick", EventArgs.Empty)
+                Assert.True(Pump(Function() server.Closed))
+                Assert.Equal("<CMD><ENCODER><MODE>0</MODE></ENCODER></CMD>", server.Lines.Last())
+                Assert.True(Pump(Function() form.connect_status.Text = "Not Connected"))
+                Assert.Empty(form.TreeView1.Nodes)
+            Finally
+                CloseMainForm(form)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DecodingSettingsReachTheNextConnect()
+        Dim dialog As New decodersettings()
+        dialog.Show()
+        dialog.bitrate.Value = 32
+        dialog.fec.Checked = False
+        dialog.savebtn.PerformClick()
+        Using server As New FakeServer()
+            UseServer(server)
+            Dim form = OpenMainForm()
+            Try
+                Play(form, server, 5)
+                Assert.Equal("<CMD><BITRATE>32000</BITRATE></CMD>", server.Lines(1))
+                Assert.Equal("<CMD><FEC>0</FEC></CMD>", server.Lines(2))
+            Finally
+                CloseMainForm(form)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTellsTheServerToStopAndExit()
+        Using server As New FakeServer()
+            UseServer(server)
+            Dim form = OpenMainForm()
+            Play(form, server, 7)
+            CloseMainForm(form)
+            Assert.True(Pump(Function() server.Lines.Contains("<EXIT></EXIT>")))
+            Dim lines = server.Lines
+            Assert.Equal("<CMD><ENCODER><MODE>0</MODE></ENCODER></CMD>", lines(lines.Count - 2))
+        End Using
+    End Sub
+
+End Class
