@@ -13,6 +13,13 @@ Public Class DragAndDropTreeView
     ''' release narrows it to that node when no drag started.
     ''' </summary>
     Private _pressedNode As TreeNode
+    ''' <summary>
+    ''' Mono begins a label edit at the press on the selected node, so the second click of a
+    ''' double-click lands in the edit box and a drag leaves the box behind. As on Windows, a lone
+    ''' click on the only selected node begins it once the double-click time passes with no press.
+    ''' </summary>
+    Private WithEvents _editTimer As New Timer With {.Interval = SystemInformation.DoubleClickTime}
+    Private _editNode As TreeNode
 
     ''' <summary>
     ''' The selected nodes in the order they were picked. Removing nodes from the tree does not
@@ -56,6 +63,8 @@ Public Class DragAndDropTreeView
 
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
         Dim info As TreeViewHitTestInfo = HitTest(e.X, e.Y)
+        _editTimer.Stop()
+        _editNode = Nothing
         ' A press on the plus/minus sign only expands or collapses.
         If info.Node IsNot Nothing AndAlso info.Location <> TreeViewHitTestLocations.PlusMinus Then
             If e.Button = MouseButtons.Left AndAlso (ModifierKeys And Keys.Control) = Keys.Control Then
@@ -68,19 +77,29 @@ Public Class DragAndDropTreeView
             ElseIf _selectedNodes.Contains(info.Node) Then
                 ' A right press keeps the selection for the context menu.
                 If e.Button = MouseButtons.Left Then _pressedNode = info.Node
+                If e.Button = MouseButtons.Left AndAlso e.Clicks = 1 AndAlso _selectedNodes.Count = 1 Then _editNode = info.Node
             Else
                 SelectOnly(info.Node)
             End If
         End If
+        Dim edit As Boolean = LabelEdit
+        LabelEdit = False
         MyBase.OnMouseDown(e)
+        LabelEdit = edit
     End Sub
 
     Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+        If _editNode IsNot Nothing AndAlso LabelEdit Then _editTimer.Start()
         If _pressedNode IsNot Nothing Then
             SelectOnly(_pressedNode)
             _pressedNode = Nothing
         End If
         MyBase.OnMouseUp(e)
+    End Sub
+
+    Private Sub EditTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _editTimer.Tick
+        _editTimer.Stop()
+        If _editNode.TreeView Is Me Then _editNode.BeginEdit()
     End Sub
 
     Protected Overrides Sub OnKeyUp(ByVal e As KeyEventArgs)

@@ -505,15 +505,14 @@ Partial Public Class RemotePlay
                 ' Only the first dragged node is used, and it plays only when its source name,
                 ' mcast and site address are all set.
                 If moveNode(0).sourcename IsNot Nothing And moveNode(0).mcast IsNot Nothing And moveNode(0).siteaddress IsNot Nothing Then
-                    ' Value is set before playing. If mcast is not numeric, or is outside the
-                    ' control's Minimum/Maximum, CInt or the setter throws, the Catch swallows it,
-                    ' and nothing plays.
-                    livewiresourcenumber.Value = CInt(moveNode(0).mcast) ' sets value
+                    ' Value is set before playing. mcast is the dotted multicast address, which CInt
+                    ' alone cannot read (the slip), so its livewire number is taken.
+                    livewiresourcenumber.Value = CInt(Common.get_livewirenumber(moveNode(0).mcast)) ' sets value
                     pressplay2(moveNode(0).mcast, moveNode(0).siteaddress, 0)
                 End If
             ElseIf e.Data.GetDataPresent(GetType(PresetButton)) Then
                 Dim buttonpress As PresetButton = TryCast(e.Data.GetData(GetType(PresetButton)), PresetButton)
-                livewiresourcenumber.Value = CInt(buttonpress.mcast) ' sets value
+                livewiresourcenumber.Value = CInt(Common.get_livewirenumber(buttonpress.mcast)) ' sets value
                 pressplay2(buttonpress.mcast, buttonpress.SiteAddress, 0)
             End If
 
