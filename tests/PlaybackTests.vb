@@ -146,4 +146,40 @@ Public Class PlaybackTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ANodeDroppedOnAWaveformPlays()
+        Using server As New FakeServer()
+            UseServer(server)
+            Dim form = OpenMainForm()
+            Try
+                Dim node As New DeviceNode("News") With {.sourcename = "News", .sourceaddress = "2001", .mcast = "239.192.7.209", .siteaddress = "127.0.0.1"}
+                Raise(form.WaveformPainter2, "OnDragDrop", New DragEventArgs(New DataObject(New List(Of DeviceNode) From {node}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+                Assert.True(Pump(Function() server.Lines.Contains("<CMD><LW>239.192.7.209</LW></CMD>")), String.Join("|", server.Lines))
+                Assert.Equal(2001D, form.livewiresourcenumber.Value)
+            Finally
+                CloseMainForm(form)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClickingAFilledPresetPlaysIt()
+        Using server As New FakeServer()
+            UseServer(server)
+            Dim form = OpenMainForm()
+            Try
+                Dim preset = CType(form.ClientPanel.Controls("Button5"), PresetButton)
+                preset.ButtonText = "Talkback"
+                preset.sourceaddress = "300"
+                preset.mcast = "239.193.1.44"
+                preset.SiteAddress = "127.0.0.1"
+                preset.PerformClick()
+                Assert.True(Pump(Function() server.Lines.Contains("<CMD><LW>239.193.1.44</LW></CMD>")), String.Join("|", server.Lines))
+                Assert.True(form.tosource.Checked)
+            Finally
+                CloseMainForm(form)
+            End Try
+        End Using
+    End Sub
+
 End Class
