@@ -218,4 +218,33 @@ Public Class UserSourcesTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub DroppedServerSourcesAreCopiedAndOwnNodesMoved()
+        Dim form = OpenWith(SavedConfig)
+        Try
+            Dim root = form.TreeView2.Nodes(0)
+            Dim studio = root.Nodes(0)
+            Dim drop = Sub(nodes As List(Of DeviceNode), target As TreeNode)
+                           Dim p = form.TreeView2.PointToScreen(New Point(target.Bounds.X + 2, target.Bounds.Y + 2))
+                           Raise(form.TreeView2, "OnDragDrop", New DragEventArgs(New DataObject(nodes), 0, p.X, p.Y, DragDropEffects.All, DragDropEffects.None))
+                       End Sub
+            Dim channel As New DeviceNode("Mic") With {.mcast = "239.192.0.102", .siteaddress = "127.0.0.1", .termid = "1001"}
+            form.TreeView1.Nodes.Add(channel)
+            drop(New List(Of DeviceNode) From {channel}, root)
+            Assert.Same(channel, form.TreeView1.Nodes(0))
+            Dim copy = CType(root.Nodes(1), DeviceNode)
+            Assert.Equal("239.192.0.102", copy.mcast)
+
+            Dim pgm = CType(studio.Nodes(0), DeviceNode)
+            drop(New List(Of DeviceNode) From {pgm}, copy)
+            Assert.Same(copy, pgm.Parent)
+            Assert.Equal(1, studio.Nodes.Count)
+            ' A node is not dropped into itself.
+            drop(New List(Of DeviceNode) From {copy}, pgm)
+            Assert.Same(root, copy.Parent)
+        Finally
+            CloseMainForm(form)
+        End Try
+    End Sub
+
 End Class
