@@ -10,12 +10,13 @@ Imports System.Threading
 Public Class FakeServer
     Implements IDisposable
 
-    Private ReadOnly listener As New TcpListener(IPAddress.Loopback, 0)
+    Private ReadOnly listener As TcpListener
     Private client As TcpClient
     Private ReadOnly received As New List(Of String)
     Public Closed As Boolean
 
-    Public Sub New()
+    Public Sub New(Optional address As String = "127.0.0.1", Optional port As Integer = 0)
+        listener = New TcpListener(IPAddress.Parse(address), port)
         listener.Start()
         Dim reader As New Thread(
             Sub()

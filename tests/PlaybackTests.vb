@@ -182,4 +182,27 @@ Public Class PlaybackTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub EachNewServerShiftsIntoTheRecentSlots()
+        Dim form = OpenMainForm()
+        Try
+            Using first As New FakeServer()
+                UseServer(first)
+                Play(form, first, 1)
+                Raise(form.stopbuttonlabel, "OnClick", EventArgs.Empty)
+                Assert.True(Pump(Function() first.Closed))
+                Using second As New FakeServer("127.0.0.2", first.Port)
+                    form.server_ip.Text = "127.0.0.2"
+                    form.PresetButton1.PerformClick()
+                    Assert.True(Pump(Function() form.serverlist1.Text = "127.0.0.2"))
+                End Using
+            End Using
+            Assert.Equal("127.0.0.1", form.serverlist2.Text)
+            Assert.True(form.serverlist2.Available)
+            Assert.Equal("127.0.0.1", RemotePlayClient.My.MySettings.Default.server2)
+        Finally
+            CloseMainForm(form)
+        End Try
+    End Sub
+
 End Class
