@@ -64,6 +64,9 @@ Public Class PlaybackTests
             Dim form = OpenMainForm()
             Try
                 Play(form, server, 1)
+                Raise(form.showsourcelabel, "OnClick", EventArgs.Empty)
+                Assert.Equal(715, form.Width)
+                Assert.True(Pump(Function() server.Lines.Contains("<CMD><ADVDUPDATE></ADVDUPDATE></CMD>")))
                 server.Send("<STATE><CREATE><TERMID>1001</TERMID><TERMNAME>Studio A</TERMNAME><TERMADDR>localhost</TERMADDR><SRCNAME>PGM</SRCNAME><SRCADDR>239.192.0.101</SRCADDR><RTPP>1</RTPP></CREATE></STATE>")
                 server.Send("<STATE><CREATE><TERMID>1001</TERMID><TERMNAME>Studio A</TERMNAME><TERMADDR>localhost</TERMADDR><SRCNAME>Mic</SRCNAME><SRCADDR>239.192.0.102</SRCADDR><RTPP>0</RTPP></CREATE></STATE>")
                 server.Send("<STATE><LW><NAME>PGM</NAME></LW></STATE>")
@@ -78,6 +81,8 @@ Public Class PlaybackTests
                 Assert.Equal("239.192.0.102", channel.mcast)
                 Assert.Equal("127.0.0.1", channel.siteaddress)
                 Assert.True(Pump(Function() form.source_name.Text = "PGM" AndAlso form.source_name.Visible))
+                Raise(form.showsourcelabel, "OnClick", EventArgs.Empty)
+                Assert.Equal(485, form.Width)
             Finally
                 CloseMainForm(form)
             End Try
@@ -85,7 +90,7 @@ Public Class PlaybackTests
     End Sub
 
     <Fact>
-    Public Sub OpusPacketsReachThePlayBufferAndStopDisconnects()
+    Public Sub OpusPacketsPlayPauseResumeAndStopDisconnects()
         Using server As New FakeServer()
             Dim udpPort = UseServer(server)
             Dim form = OpenMainForm()
@@ -97,6 +102,12 @@ Public Class PlaybackTests
                                    Return buffer IsNot Nothing AndAlso buffer.BufferedBytes > 0
                                End Function
                 Assert.True(Pump(buffered, 5000))
+                Assert.True(Pump(Function() form.ToolStripStatusLabel1.Text = "Playing"))
+                Raise(form.playlabelbutton, "OnClick", EventArgs.Empty)
+                Assert.Equal("Paused", form.ToolStripStatusLabel1.Text)
+                Assert.Equal("PLAY", form.playlabelbutton.Text)
+                Raise(form.playlabelbutton, "OnClick", EventArgs.Empty)
+                Assert.Equal("PAUSE", form.playlabelbutton.Text)
                 Assert.True(Pump(Function() form.ToolStripStatusLabel1.Text = "Playing"))
                 ' The slider is decibels below its top: 20 steps down is a tenth of the amplitude.
                 form.TrackBar1.Value = form.TrackBar1.MaxValue - 20
@@ -200,6 +211,21 @@ Public Class PlaybackTests
             Assert.Equal("127.0.0.1", form.serverlist2.Text)
             Assert.True(form.serverlist2.Available)
             Assert.Equal("127.0.0.1", RemotePlayClient.My.MySettings.Default.server2)
+        Finally
+            CloseMainForm(form)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub HidingUserSourcesShrinksTheWindowAndShowingRestoresIt()
+        Dim form = OpenMainForm()
+        Try
+            Dim height = form.Height
+            Raise(form.showuserlabel, "OnClick", EventArgs.Empty)
+            Assert.Equal(380, form.Height)
+            Assert.Equal("Show User Sources", form.showuserlabel.Text)
+            Raise(form.showuserlabel, "OnClick", EventArgs.Empty)
+            Assert.Equal(height, form.Height)
         Finally
             CloseMainForm(form)
         End Try
