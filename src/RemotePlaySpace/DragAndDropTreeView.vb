@@ -20,6 +20,13 @@ Public Class DragAndDropTreeView
     ''' </summary>
     Private WithEvents _editTimer As New Timer With {.Interval = SystemInformation.DoubleClickTime}
     Private _editNode As TreeNode
+    ''' <summary>
+    ''' Mono raises ItemDrag for the node under the pointer once it has moved, and none when no node
+    ''' lies there. As on Windows, a drag carries the node that was pressed, and it starts once the
+    ''' pointer leaves the drag rectangle around the press.
+    ''' </summary>
+    Private _dragNode As TreeNode
+    Private _dragBox As Rectangle
 
     ''' <summary>
     ''' The selected nodes in the order they were picked. Removing nodes from the tree does not
@@ -63,8 +70,12 @@ Public Class DragAndDropTreeView
 
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
         Dim info As TreeViewHitTestInfo = HitTest(e.X, e.Y)
+        ' Mono's tree takes the keyboard on a right press only; on Windows any press gives it.
+        Focus()
         _editTimer.Stop()
         _editNode = Nothing
+        _dragNode = If(e.Button = MouseButtons.Left, info.Node, Nothing)
+        _dragBox = New Rectangle(e.X - SystemInformation.DragSize.Width \ 2, e.Y - SystemInformation.DragSize.Height \ 2, SystemInformation.DragSize.Width, SystemInformation.DragSize.Height)
         ' A press on the plus/minus sign only expands or collapses.
         If info.Node IsNot Nothing AndAlso info.Location <> TreeViewHitTestLocations.PlusMinus Then
             If e.Button = MouseButtons.Left AndAlso (ModifierKeys And Keys.Control) = Keys.Control Then
@@ -88,7 +99,15 @@ Public Class DragAndDropTreeView
         LabelEdit = edit
     End Sub
 
+    Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+        MyBase.OnMouseMove(e)
+        If _dragNode IsNot Nothing AndAlso e.Button = MouseButtons.Left AndAlso Not _dragBox.Contains(e.Location) Then
+            OnItemDrag(New ItemDragEventArgs(MouseButtons.Left, _dragNode))
+        End If
+    End Sub
+
     Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+        _dragNode = Nothing
         If _editNode IsNot Nothing AndAlso LabelEdit Then _editTimer.Start()
         If _pressedNode IsNot Nothing Then
             SelectOnly(_pressedNode)
@@ -113,11 +132,12 @@ Public Class DragAndDropTreeView
 
     Protected Overrides Sub OnItemDrag(ByVal e As ItemDragEventArgs)
         MyBase.OnItemDrag(e)
-        Dim dragged As DeviceNode = TryCast(e.Item, DeviceNode)
+        Dim dragged As DeviceNode = TryCast(_dragNode, DeviceNode)
         If e.Button <> MouseButtons.Left OrElse dragged Is Nothing Then Return
         _pressedNode = Nothing
+        _dragNode = Nothing
         If Not _selectedNodes.Contains(dragged) Then SelectOnly(dragged)
-        ' The node under the pointer goes first: drop targets that take one source use the first.
+        ' The pressed node goes first: drop targets that take one source use the first.
         Dim list As New List(Of DeviceNode) From {dragged}
         For Each node As TreeNode In _selectedNodes
             Dim selected As DeviceNode = TryCast(node, DeviceNode)
