@@ -187,6 +187,41 @@ Public Class PlaybackTests
                 preset.PerformClick()
                 Assert.True(Pump(Function() server.Lines.Contains("<CMD><LW>239.193.1.44</LW></CMD>")), String.Join("|", server.Lines))
                 Assert.True(form.tosource.Checked)
+
+                ' Renamed to another number, it plays that number in its own direction, whatever
+                ' the From/To Source buttons show.
+                form.fromsource.Checked = True
+                form.ContextMenuStrip1.Tag = preset.Name
+                AnswerDialog("Preset", "OK", Sub(dialog) CType(dialog, rename).sourcebox.Value = 301)
+                form.RenamePresetToolStripMenuItem.PerformClick()
+                preset.PerformClick()
+                Assert.True(Pump(Function() server.Lines.Contains("<CMD><LW>239.193.1.45</LW></CMD>")), String.Join("|", server.Lines))
+
+                ' Cleared, it holds no source: a click while playing only pauses.
+                Assert.True(Pump(Function() GetField(form, "_waveOut") IsNot Nothing))
+                form.ClearPresetToolStripMenuItem.PerformClick()
+                Dim sent = server.Lines.Count
+                preset.PerformClick()
+                Assert.Equal("PLAY", form.playlabelbutton.Text)
+                Pump(Function() False, 300)
+                Assert.Equal(sent, server.Lines.Count)
+            Finally
+                CloseMainForm(form)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheStartVolumeFollowsTheSlider()
+        Using server As New FakeServer()
+            UseServer(server)
+            Dim form = OpenMainForm()
+            Try
+                form.TrackBar1.Value = form.TrackBar1.MaxValue - 40
+                Play(form, server, 101)
+                Assert.True(Pump(Function() GetField(form, "volumeProvider") IsNot Nothing))
+                ' 40 steps under the top are -40 dB, a hundredth of the amplitude.
+                Assert.Equal(0.01F, CType(GetField(form, "volumeProvider"), VolumeWaveProvider16).Volume, 4)
             Finally
                 CloseMainForm(form)
             End Try

@@ -52,6 +52,7 @@ Public Class UserSourcesTests
             Assert.Equal("PGM", Preset(form, 1).Text)
             Assert.Equal("127.0.0.1", Preset(form, 1).SiteAddress)
             Assert.Equal("239.192.0.101", Preset(form, 1).mcast)
+            Assert.Equal("101", Preset(form, 1).sourceaddress)
         Finally
             CloseMainForm(form)
         End Try
@@ -125,6 +126,10 @@ Public Class UserSourcesTests
         Dim form = OpenWith(SavedConfig)
         Try
             Dim studio = form.TreeView2.Nodes(0).Nodes(0)
+            ' A left press gives the tree the keys, wherever they were.
+            form.livewiresourcenumber.Focus()
+            Raise(form.TreeView2, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, studio.Bounds.X + 2, studio.Bounds.Y + 2, 0))
+            Assert.True(form.TreeView2.Focused)
             SelectOnly(form, studio.Nodes(0))
             AnswerDialog("Are You Sure?", "Cancel")
             KeyOn(form, studio.Nodes(0), Keys.Delete)
@@ -207,12 +212,13 @@ Public Class UserSourcesTests
             form.AdvancedToolStripMenuItem.PerformClick()
             Assert.False(saved.basicmode)
             Assert.False(form.BasicToolStripMenuItem.Checked)
-            Assert.True(browserOffered(device))
             Assert.False(browserOffered(form.TreeView2.Nodes(0)))
+            Assert.True(browserOffered(device))
 
             form.BasicToolStripMenuItem.PerformClick()
             Assert.True(saved.basicmode)
             Assert.False(form.AdvancedToolStripMenuItem.Checked)
+            Assert.False(browserOffered(device))
         Finally
             CloseMainForm(form)
         End Try

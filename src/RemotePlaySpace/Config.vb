@@ -33,6 +33,7 @@ Public Class config
                 Dim pb As PresetButton = form.Controls(4).Controls("Button" & a.ToString + 1)
                 pb.Text = CStr(nl(a).Attributes.ItemOf("text").Value)
                 pb.sourcename = CStr(nl(a).Attributes.ItemOf("sourcename").Value)
+                pb.sourceaddress = CStr(nl(a).Attributes.ItemOf("sourceaddress").Value)
                 pb.mcast = CStr(nl(a).Attributes.ItemOf("mcast").Value)
                 pb.SiteAddress = CStr(nl(a).Attributes.ItemOf("site").Value)
             Next

@@ -254,9 +254,8 @@ Partial Public Class RemotePlay
             If _waveOut Is Nothing AndAlso _playBuffer Is Nothing Then
                 _playBuffer = New NAudio.Wave.BufferedWaveProvider(New NAudio.Wave.WaveFormat(48000, 16, 2)) With {.BufferDuration = TimeSpan.FromSeconds(20), .DiscardOnBufferOverflow = True}
                 volumeProvider = New NAudio.Wave.VolumeWaveProvider16(_playBuffer)
-                ' At creation the volume is Value/1000. From then on pressPlay sets it with the
-                ' decibel formula.
-                volumeProvider.Volume = (TrackBar1.Value / 1000)
+                ' The slider's decibel mapping, as in pressPlay and TrackBar1_ValueChanged.
+                volumeProvider.Volume = CSng(10 ^ ((TrackBar1.Value - TrackBar1.MaxValue) / 20))
                 _waveOut = New NAudio.Wave.WaveOut() With {.DeviceNumber = My.Settings.waveoutdevice}
                 _waveOut.Init(volumeProvider)
                 progressBarBuffer.Maximum = _playBuffer.BufferDuration.TotalMilliseconds

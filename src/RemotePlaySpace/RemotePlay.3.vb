@@ -384,6 +384,10 @@ Partial Public Class RemotePlay
                     ToolStripMenuItem5.Visible = False
                     LaunchBrowserToolStripMenuItem.Visible = False
                 End If
+            Else
+                ' Basic mode offers no browser, whatever Advanced left shown.
+                ToolStripMenuItem5.Visible = False
+                LaunchBrowserToolStripMenuItem.Visible = False
             End If
         Else
             ToolStripMenuItem5.Visible = False
@@ -531,6 +535,7 @@ Partial Public Class RemotePlay
                 .ButtonText = ""
                 .sourceaddress = ""
                 .sourcename = ""
+                .mcast = ""
             End With
         Catch ex As Exception
 
@@ -552,6 +557,10 @@ Partial Public Class RemotePlay
         Dim rename As New rename(preset_control.sourcename, preset_control.sourceaddress, "")
 
         If rename.ShowDialog = Windows.Forms.DialogResult.OK Then
+            ' What the preset plays is mcast: the new number keeps the preset's direction, which
+            ' its old address tells, or the From/To Source buttons where it has none.
+            Dim backfeed As Boolean = If(String.IsNullOrEmpty(preset_control.mcast), tosource.Checked, Utils.get_backfeed(preset_control.mcast) <> "")
+            preset_control.mcast = Common.ToLivewireAddress(CInt(rename.PresetSource), backfeed).ToString
             preset_control.sourceaddress = rename.PresetSource
             preset_control.sourcename = rename.PresetName
             ' The button caption follows the new name as well as sourcename.
