@@ -69,6 +69,12 @@ Partial Public Class RemotePlay
     ''' the source list requested on connect.
     ''' </summary>
     Private Sub SetStateConnected()
+        ' TcpAsyncvb raises its connection events on socket threads; these three run on the UI
+        ' thread, since they set controls and start or stop decoding.
+        If InvokeRequired Then
+            Invoke(New MethodInvoker(AddressOf SetStateConnected))
+            Exit Sub
+        End If
         UpdateServerList()
         UpdateStatusText(StatusStrip1, "Connected", "connect_status")
         UpdateStatusIcon(StatusStrip1, My.Resources.connected, "connect_status")
@@ -94,6 +100,10 @@ Partial Public Class RemotePlay
     End Sub
 
     Private Sub SetStateDisconnected()
+        If InvokeRequired Then
+            Invoke(New MethodInvoker(AddressOf SetStateDisconnected))
+            Exit Sub
+        End If
 
         ' Resetting the caption to PLAY sends the next press down the start path of pressplay2.
         UpdateText(playlabelbutton, "PLAY")
@@ -106,6 +116,10 @@ Partial Public Class RemotePlay
     End Sub
 
     Private Sub SetStateFailed()
+        If InvokeRequired Then
+            Invoke(New MethodInvoker(AddressOf SetStateFailed))
+            Exit Sub
+        End If
         UpdateStatusText(StatusStrip1, "Connection Failed", "connect_status")
         UpdateStatusIcon(StatusStrip1, My.Resources.failed, "connect_status")
 

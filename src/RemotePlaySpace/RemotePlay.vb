@@ -17,10 +17,10 @@ Inherits Form
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' The UI helpers below marshal through Invoke or BeginInvoke, but the audio thread's meter
-        ' events repaint the waveforms (WaveformPainter.AddMax) and the network thread sets the
-        ' source number directly; Mono throws on such cross-thread handle access while this is True.
-        CheckForIllegalCrossThreadCalls = False
+        ' Cross-thread access to controls throws while this is True, which is why every UI helper
+        ' below marshals through Invoke or BeginInvoke when called from the network or audio
+        ' threads.
+        CheckForIllegalCrossThreadCalls = True
 
         Me.Width = 485
         Me.Height = My.Settings.formheight
@@ -555,6 +555,10 @@ Inherits Form
     End Sub
 
     Private Sub OnPostVolumeMeter(ByVal sender As Object, ByVal e As StreamVolumeEventArgs)
+        If InvokeRequired Then
+            BeginInvoke(New EventHandler(Of StreamVolumeEventArgs)(AddressOf OnPostVolumeMeter), sender, CopyOf(e))
+            Exit Sub
+        End If
 
         ' Index 0 and 1 are the left and right channels of the stereo chain.
         update_meters(e.MaxSampleValues(0), ProgressBarGradient1, leftdbmeter, "L")
@@ -627,12 +631,24 @@ Inherits Form
     ''' bars.
     ''' </summary>
     Private Sub OnPreVolumeMeter(ByVal sender As Object, ByVal e As StreamVolumeEventArgs)
+        If InvokeRequired Then
+            BeginInvoke(New EventHandler(Of StreamVolumeEventArgs)(AddressOf OnPreVolumeMeter), sender, CopyOf(e))
+            Exit Sub
+        End If
 
         WaveformPainter2.AddMax(e.MaxSampleValues(0))
         WaveformPainter3.AddMax(e.MaxSampleValues(1))
 
     End Sub
 
+
+    ''' <summary>
+    ''' The meter events come on the UDP thread, which BeginInvoke does not hold up; NAudio reuses
+    ''' its peak array for the next event, so the UI thread is handed a copy.
+    ''' </summary>
+    Private Shared Function CopyOf(ByVal e As StreamVolumeEventArgs) As StreamVolumeEventArgs
+        Return New StreamVolumeEventArgs With {.MaxSampleValues = CType(e.MaxSampleValues.Clone(), Single())}
+    End Function
 
     Public Sub UpdateColor(contol As Object, color As Color, text_ As String)
 
