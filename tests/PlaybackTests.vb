@@ -90,6 +90,26 @@ Public Class PlaybackTests
     End Sub
 
     <Fact>
+    Public Sub AFailedConnectIsToldAndLeavesTheWindowUsable()
+        Using server As New FakeServer()
+            UseServer(server)
+            Dim form = OpenMainForm()
+            Try
+                ' Nothing listens on 127.0.0.2; the message box comes from the socket thread.
+                Dim told = False
+                AnswerDialog("Connect Failed!", "OK", Sub(box) told = CStr(GetField(box, "msgbox_text")) = "Unable to connect to remote machine")
+                form.server_ip.Text = "127.0.0.2"
+                form.PresetButton1.PerformClick()
+                Assert.True(Pump(Function() form.connect_status.Text = "Connection Failed"))
+                Assert.True(Pump(Function() told AndAlso Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Text = "Connect Failed!")))
+                Assert.True(form.Enabled)
+            Finally
+                CloseMainForm(form)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OpusPacketsPlayPauseResumeAndStopDisconnects()
         Using server As New FakeServer()
             Dim udpPort = UseServer(server)

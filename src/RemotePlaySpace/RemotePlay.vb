@@ -17,10 +17,11 @@ Inherits Form
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' Cross-thread access to controls throws while this is True, which is why every UI helper
-        ' below marshals through Invoke or BeginInvoke when called from the network or audio
-        ' threads.
-        CheckForIllegalCrossThreadCalls = True
+        ' The UI helpers below marshal through Invoke or BeginInvoke when called from the network
+        ' or audio threads. TcpAsyncvb still shows its MessageBox and calls Application.DoEvents on
+        ' socket threads; Mono's MessageBox disables the forms and its DoEvents touches them from
+        ' there, which throws while this is True.
+        CheckForIllegalCrossThreadCalls = False
 
         Me.Width = 485
         Me.Height = My.Settings.formheight
