@@ -110,6 +110,26 @@ Public Class PlaybackTests
     End Sub
 
     <Fact>
+    Public Sub EachNumberTypedAndEnteredIsPlayed()
+        Using server As New FakeServer()
+            UseServer(server)
+            Dim form = OpenMainForm()
+            Try
+                form.server_ip.Text = "127.0.0.1"
+                ' Typing changes the text of the box's own text box; a one-key change follows a play.
+                Dim box = form.livewiresourcenumber.Controls.OfType(Of TextBox)().First()
+                For Each typed In {({"602", "239.192.2.90"}), ({"7", "239.192.0.7"})}
+                    box.Text = typed(0)
+                    Raise(form.livewiresourcenumber, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                    Assert.True(Pump(Function() server.Lines.Contains("<CMD><LW>" & typed(1) & "</LW></CMD>")), String.Join("|", server.Lines))
+                Next
+            Finally
+                CloseMainForm(form)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OpusPacketsPlayPauseResumeAndStopDisconnects()
         Using server As New FakeServer()
             Dim udpPort = UseServer(server)

@@ -188,6 +188,18 @@ Partial Public Class RemotePlay
     End Sub
 
 
+    ''' <summary>
+    ''' Mono's NumericUpDown keeps its "changing text" mark on when its own formatting leaves the
+    ''' text as it was, and then takes the next typed change for that formatting, so Value would
+    ''' keep the old number. The typed number is taken here, within the box's range.
+    ''' </summary>
+    Private Sub livewiresourcenumber_TextChanged(sender As Object, e As EventArgs) Handles livewiresourcenumber.TextChanged
+        Dim typed As Decimal
+        If Decimal.TryParse(livewiresourcenumber.Text, typed) Then
+            livewiresourcenumber.Value = Math.Min(Math.Max(typed, livewiresourcenumber.Minimum), livewiresourcenumber.Maximum)
+        End If
+    End Sub
+
     Private Sub livewiresourcenumber_KeyDown(sender As Object, e As KeyEventArgs) Handles livewiresourcenumber.KeyDown
         ' Key code 13 is Keys.Enter.
         If e.KeyCode = 13 Then 'if you press enter
