@@ -672,6 +672,14 @@ Inherits Form
 
         ' Cleared first so ListenerThread leaves its loop at the next check.
         connected = False
+        If udpListener IsNot Nothing Then
+            ' Closing the socket ends a Receive that is still blocked in ListenerThread with a
+            ' SocketException, which that thread catches to finish. A packet taken just before is
+            ' still decoded, so the output and the decoder are released once the thread has ended.
+            udpListener.Close()
+            udpListener = Nothing
+            UDP.Join()
+        End If
         PlayBackState.State = b.Stopped
         If _waveOut IsNot Nothing Then
             _waveOut.Stop()
@@ -687,13 +695,6 @@ Inherits Form
         If _decoder IsNot Nothing Then
             _decoder.Dispose()
             _decoder = Nothing
-        End If
-
-        If udpListener IsNot Nothing Then
-            ' Closing the socket ends a Receive that is still blocked in ListenerThread with a
-            ' SocketException, which that thread catches to finish.
-            udpListener.Close()
-            udpListener = Nothing
         End If
 
         endPoint = Nothing
