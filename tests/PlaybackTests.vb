@@ -130,6 +130,35 @@ Public Class PlaybackTests
     End Sub
 
     <Fact>
+    Public Sub EnterInTheConnectBoxConnectsOnceOnEitherKeyEvent()
+        Using server As New FakeServer()
+            UseServer(server)
+            Dim form = OpenMainForm()
+            Try
+                form.FileToolStripMenuItem.ShowDropDown()
+                form.ConnectToServerToolStripMenuItem.ShowDropDown()
+                form.server_ip.Text = "127.0.0.1"
+                Dim switches = Function() server.Lines.Where(Function(l) l.Contains("<LW>")).Count()
+                ' Under Mono, Enter over an unselected box raises KeyDown; its KeyUp comes once the menu is closed.
+                Raise(form.server_ip.TextBox, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                Assert.True(Pump(Function() switches() > 0), String.Join("|", server.Lines))
+                Assert.False(form.ConnectToServerToolStripMenuItem.DropDown.Visible)
+                Pump(Function() False, 500)
+                Dim once = server.Lines.Count
+                Raise(form.server_ip.TextBox, "OnKeyUp", New KeyEventArgs(Keys.Enter))
+                Pump(Function() False, 500)
+                Assert.Equal(once, server.Lines.Count)
+                ' Over a selected box the drop-down clicks the item and closes; only the KeyUp comes.
+                Dim before = switches()
+                Raise(form.server_ip.TextBox, "OnKeyUp", New KeyEventArgs(Keys.Enter))
+                Assert.True(Pump(Function() switches() > before))
+            Finally
+                CloseMainForm(form)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OpusPacketsPlayPauseResumeAndStopDisconnects()
         Using server As New FakeServer()
             Dim udpPort = UseServer(server)

@@ -423,16 +423,25 @@ Partial Public Class RemotePlay
             End If
         End If
     End Sub
+    Private serverIpEnterDown As Boolean
     ''' <summary>
-    ''' Mono's drop-down takes Enter as a dialog key and raises no KeyDown for it, so the key is
-    ''' read on KeyUp.
+    ''' Under Mono, Enter in the box comes by one of two routes. While the drop-down has the box's
+    ''' item selected (that depends on how the pointer came onto it), the drop-down takes Enter as a
+    ''' dialog key, clicks the item and closes, and only the KeyUp reaches the box. Otherwise KeyDown
+    ''' comes, as on Windows. Each Enter connects once: a KeyUp after a KeyDown that did is passed over.
     ''' </summary>
-    Private Sub server_ip_KeyDown(sender As Object, e As KeyEventArgs) Handles server_ip.KeyUp
+    Private Sub server_ip_KeyDown(sender As Object, e As KeyEventArgs) Handles server_ip.KeyDown
+        serverIpEnterDown = (e.KeyValue = Keys.Enter)
         If e.KeyValue = Keys.Enter Then
             pressplay2(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 0)
-            ' Hiding the owner closes the connect dropdown once a connection is requested.
-            ConnectToServerToolStripMenuItem.Owner.Hide()
+            ' Closing the owner closes the connect dropdown with it once a connection is requested
+            ' (under Mono, hiding the owner left the connect dropdown open, holding the keys).
+            DirectCast(ConnectToServerToolStripMenuItem.Owner, ToolStripDropDown).Close()
         End If
+    End Sub
+    Private Sub server_ip_KeyUp(sender As Object, e As KeyEventArgs) Handles server_ip.KeyUp
+        If Not serverIpEnterDown Then server_ip_KeyDown(sender, e)
+        serverIpEnterDown = False
     End Sub
     Private Sub serverlist3_Click(sender As Object, e As EventArgs) Handles _
             serverlist3.Click, serverlist2.Click, serverlist1.Click, serverlist4.Click, serverlist5.Click, serverlist6.Click
