@@ -140,7 +140,7 @@ Public Class TcpAsyncvb
             If (iReceivedCount > 0) Then
                 ' Server messages end with CRLF, but one receive can end mid-message, so the last
                 ' piece may be a fragment that parseMessages holds back.
-                Dim strmsgs() As String = Split(Text.Encoding.ASCII.GetString(Me.byteData, 0, iReceivedCount), vbCrLf)
+                Dim strmsgs() As String = Split(Text.Encoding.UTF8.GetString(Me.byteData, 0, iReceivedCount), vbCrLf)
 
                 Dim m_xmld As XmlDocument
                 m_xmld = Nothing
@@ -148,20 +148,15 @@ Public Class TcpAsyncvb
                 m_xmld = New XmlDocument()
 
                 'Load in the received string into an xml document
-                Try
-
-                    Dim i As Integer = 0
-                    Do While i <= strmsgs.Count - 1
-
+                ' A line that fails to parse is passed over; the lines after it are still read.
+                Dim i As Integer = 0
+                Do While i <= strmsgs.Count - 1
+                    Try
                         Me.parseMessages(strmsgs(i), m_xmld)
-
-
-                        i += 1
-                    Loop
-
-                Catch ex As Exception
-
-                End Try
+                    Catch ex As Exception
+                    End Try
+                    i += 1
+                Loop
 
                 ' The next receive is started only after the whole chunk is parsed, so chunks are
                 ' handled one at a time and in order.
@@ -172,6 +167,10 @@ Public Class TcpAsyncvb
                 cm.sock.Close()
                 RaiseEvent Disconnected(Me, New EventArgs())
             End If
+        Catch ex As SocketException When ex.SocketErrorCode = SocketError.ConnectionReset
+            ' A connection reset by the server ends as a close by it does.
+            cm.sock.Close()
+            RaiseEvent Disconnected(Me, New EventArgs())
         Catch ex As Exception
 
         End Try

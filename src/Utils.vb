@@ -48,7 +48,9 @@ Public Class Utils
     '#################################################################
     ' public method to test if a click occurred on a node's text
     Public Shared Function IsClickOnText(treeView As TreeView, node As TreeNode, location As Point) As Boolean
-        If treeView.HitTest(location) Is Nothing Then
+        ' HitTest always gives an answer; it tells which node and which part of it lies there.
+        Dim info As TreeViewHitTestInfo = treeView.HitTest(location)
+        If info.Node IsNot node OrElse info.Location <> TreeViewHitTestLocations.Label Then
             Return False
         Else
             Return True
@@ -194,7 +196,7 @@ Public Class Utils
         Catch ex As Exception
             Return ""
         End Try
-        Return ""
+        Return ipv.ToString()
     End Function
 
 

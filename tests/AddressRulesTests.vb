@@ -23,6 +23,11 @@ Public Class AddressRulesTests
     End Sub
 
     <Fact>
+    Public Sub AServerGivenAsAnAddressKeepsIt()
+        Assert.Equal("127.0.0.1", Utils.GetIp("127.0.0.1"))
+    End Sub
+
+    <Fact>
     Public Sub StreamTypeAndDirectionLabels()
         Assert.Equal("Live", Utils.getStreamType("1"))
         Assert.Equal("Standard", Utils.getStreamType("0"))

@@ -52,8 +52,14 @@ Public Class FakeServer
     End Property
 
     Public Sub Send(line As String)
-        Dim bytes = Text.Encoding.ASCII.GetBytes(line & vbCrLf)
+        Dim bytes = Text.Encoding.UTF8.GetBytes(line & vbCrLf)
         client.GetStream().Write(bytes, 0, bytes.Length)
+    End Sub
+
+    ''' <summary>Drops the connection with a reset, as a server that fails does.</summary>
+    Public Sub Reset()
+        client.Client.LingerState = New LingerOption(True, 0)
+        client.Client.Close()
     End Sub
 
     ''' <summary>One 20 ms Opus frame of a 440 Hz tone, 48 kHz mono, as one datagram.</summary>

@@ -45,15 +45,18 @@ Public Module Harness
     End Function
 
     ''' <summary>
-    ''' While a modal dialog with the given caption is open, fill it and press the named button.
+    ''' While a modal dialog with the given caption is open, fill it and press the named button;
+    ''' as many times as there are dialogs to answer.
     ''' </summary>
-    Public Sub AnswerDialog(caption As String, button As String, Optional fill As Action(Of Form) = Nothing)
+    Public Sub AnswerDialog(caption As String, button As String, Optional fill As Action(Of Form) = Nothing, Optional times As Integer = 1)
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
+        Dim answered As New List(Of Form)
         AddHandler timer.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms
-                    If f.Text = caption Then
-                        timer.Stop()
+                    If f.Text = caption AndAlso Not TypeOf f Is RemotePlay AndAlso Not answered.Contains(f) Then
+                        answered.Add(f)
+                        If answered.Count = times Then timer.Stop()
                         If fill IsNot Nothing Then fill(f)
                         FindButton(f, button).PerformClick()
                         Exit For

@@ -51,6 +51,10 @@ Public Class PlaybackTests
                 Assert.Contains("<CMD><LW>239.192.0.101</LW></CMD>", lines)
                 Assert.True(Pump(Function() form.connect_status.Text = "Connected"))
                 Assert.Equal("127.0.0.1", form.serverlist1.Text)
+                ' A connection reset by the server is a disconnect too.
+                server.Reset()
+                Assert.True(Pump(Function() form.connect_status.Text = "Not Connected"))
+                Assert.Equal("PLAY", form.playlabelbutton.Text)
             Finally
                 CloseMainForm(form)
             End Try
@@ -69,7 +73,8 @@ Public Class PlaybackTests
                 Assert.True(Pump(Function() server.Lines.Contains("<CMD><ADVDUPDATE></ADVDUPDATE></CMD>")))
                 server.Send("<STATE><CREATE><TERMID>1001</TERMID><TERMNAME>Studio A</TERMNAME><TERMADDR>localhost</TERMADDR><SRCNAME>PGM</SRCNAME><SRCADDR>239.192.0.101</SRCADDR><RTPP>1</RTPP></CREATE></STATE>")
                 server.Send("<STATE><CREATE><TERMID>1001</TERMID><TERMNAME>Studio A</TERMNAME><TERMADDR>localhost</TERMADDR><SRCNAME>Mic</SRCNAME><SRCADDR>239.192.0.102</SRCADDR><RTPP>0</RTPP></CREATE></STATE>")
-                server.Send("<STATE><LW><NAME>PGM</NAME></LW></STATE>")
+                ' A line that fails to parse costs none after it in the same receive; names are UTF-8.
+                server.Send("<STATE><CREATE><TERMNAME>Broken</TERMNAME></CREATE></STATE>" & vbCrLf & "<STATE><LW><NAME>PGM Café</NAME></LW></STATE>")
                 Assert.True(Pump(Function() form.TreeView1.Nodes.Count = 1 AndAlso form.TreeView1.Nodes(0).Nodes.Count = 2))
                 Dim device = CType(form.TreeView1.Nodes(0), DeviceNode)
                 Assert.Equal("Studio A", device.Text)
@@ -80,7 +85,19 @@ Public Class PlaybackTests
                 Assert.Equal("Standard", channel.Nodes(1).Nodes(0).Text)
                 Assert.Equal("239.192.0.102", channel.mcast)
                 Assert.Equal("127.0.0.1", channel.siteaddress)
-                Assert.True(Pump(Function() form.source_name.Text = "PGM" AndAlso form.source_name.Visible))
+                Assert.True(Pump(Function() form.source_name.Text = "PGM Café" AndAlso form.source_name.Visible), form.source_name.Text)
+                ' A device line read as the connection closes has no server address for its sources:
+                ' the user is told why, once for the device and once for its source, and the tree
+                ' still draws.
+                Dim client = form.tcp_client
+                Raise(form.stopbuttonlabel, "OnClick", EventArgs.Empty)
+                Assert.True(Pump(Function() server.Closed))
+                Dim told As New List(Of String)
+                AnswerDialog("RemotePlayClient", "OK", Sub(box) told.Add(CStr(GetField(box, "msgbox_text"))), 2)
+                client.parseMessages("<STATE><CREATE><TERMID>1002</TERMID><TERMNAME>News</TERMNAME><TERMADDR>localhost</TERMADDR><SRCNAME>Booth</SRCNAME><SRCADDR>239.192.7.209</SRCADDR><RTPP>1</RTPP></CREATE></STATE>", New Xml.XmlDocument)
+                Assert.Equal(2, told.Count)
+                Assert.DoesNotContain("", told)
+                Assert.True(form.TreeView1.Nodes(0).IsVisible)
                 Raise(form.showsourcelabel, "OnClick", EventArgs.Empty)
                 Assert.Equal(485, form.Width)
             Finally
@@ -178,6 +195,17 @@ Public Class PlaybackTests
                 Raise(form.playlabelbutton, "OnClick", EventArgs.Empty)
                 Assert.Equal("PAUSE", form.playlabelbutton.Text)
                 Assert.True(Pump(Function() form.ToolStripStatusLabel1.Text = "Playing"))
+                ' Each packet's samples reach the meters once: a notification every 4800 stereo
+                ' frames is one every ten 20 ms packets here, as the buffer reads them.
+                Dim notifications = 0
+                AddHandler CType(GetField(form, "sampleChannel"), SampleProviders.SampleChannel).PreVolumeMeter, Sub() Threading.Interlocked.Increment(notifications)
+                Dim metered = Function() CInt(GetField(form, "packetcount"))
+                Dim first = metered()
+                Assert.True(Pump(Function()
+                                     FakeServer.SendTone(udpPort)
+                                     Return metered() >= first + 40
+                                 End Function))
+                Assert.InRange(notifications, 3, (metered() - first) \ 10 + 1)
                 ' The slider is decibels below its top: 20 steps down is a tenth of the amplitude.
                 form.TrackBar1.Value = form.TrackBar1.MaxValue - 20
                 Assert.Equal(0.1F, CType(GetField(form, "volumeProvider"), VolumeWaveProvider16).Volume, 3)
@@ -187,6 +215,31 @@ Public Class PlaybackTests
                 Assert.Equal("<CMD><ENCODER><MODE>0</MODE></ENCODER></CMD>", server.Lines.Last())
                 Assert.True(Pump(Function() form.connect_status.Text = "Not Connected"))
                 Assert.Empty(form.TreeView1.Nodes)
+            Finally
+                CloseMainForm(form)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StopWhenStoppedStartsNothingAndPauseComesBeforeTheOutput()
+        Using server As New FakeServer()
+            UseServer(server)
+            Dim form = OpenMainForm()
+            Try
+                form.server_ip.Text = "127.0.0.1"
+                ' A click on the stop button, where no label or icon covers it.
+                Raise(form.ShapeContainer1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 382, 10, 0))
+                Raise(form.ShapeContainer1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 382, 10, 0))
+                Pump(Function() False, 500)
+                Assert.Empty(server.Lines)
+                Assert.Equal("PLAY", form.playlabelbutton.Text)
+                ' PLAY then PAUSE before the first timer tick builds the output.
+                form.PresetButton1.PerformClick()
+                Raise(form.playlabelbutton, "OnClick", EventArgs.Empty)
+                Assert.Equal("Paused", form.ToolStripStatusLabel1.Text)
+                Raise(form.playlabelbutton, "OnClick", EventArgs.Empty)
+                Assert.True(Pump(Function() form.ToolStripStatusLabel1.Text = "Playing"))
             Finally
                 CloseMainForm(form)
             End Try
@@ -236,6 +289,13 @@ Public Class PlaybackTests
                 Raise(form.WaveformPainter2, "OnDragDrop", New DragEventArgs(New DataObject(New List(Of DeviceNode) From {node}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
                 Assert.True(Pump(Function() server.Lines.Contains("<CMD><LW>239.192.7.209</LW></CMD>")), String.Join("|", server.Lines))
                 Assert.Equal(2001D, form.livewiresourcenumber.Value)
+                ' So does a preset dropped on the number box.
+                Dim preset = CType(form.ClientPanel.Controls("Button2"), PresetButton)
+                preset.mcast = "239.192.0.102"
+                preset.SiteAddress = "127.0.0.1"
+                Raise(form.livewiresourcenumber, "OnDragDrop", New DragEventArgs(New DataObject(preset), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+                Assert.True(Pump(Function() server.Lines.Contains("<CMD><LW>239.192.0.102</LW></CMD>")), String.Join("|", server.Lines))
+                Assert.Equal(102D, form.livewiresourcenumber.Value)
             Finally
                 CloseMainForm(form)
             End Try

@@ -72,6 +72,11 @@ Public Class UserSourcesTests
             Preset(form, 2).ButtonText = ""
             config.ImportNodes(form.TreeView2, form, exported)
             Assert.Equal(before, Describe(form))
+            ' A file that can't be written is told, not passed over.
+            Dim told = ""
+            AnswerDialog("Failed to save user sources", "OK", Sub(box) told = CStr(GetField(box, "msgbox_text")))
+            config.ExportNodes(form.TreeView2, form, Path.Combine(ExeFolder, "missing", "exported.xml"))
+            Assert.Contains("missing", told)
         Finally
             CloseMainForm(form)
             File.Delete(exported)
@@ -107,6 +112,15 @@ Public Class UserSourcesTests
 
             SelectOnly(form, studio.Nodes(0))
             KeyOn(form, studio.Nodes(0), Keys.Control Or Keys.C)
+            ' After a press on empty space no node is at hand: the keys do nothing, and the copy
+            ' waits for the next paste.
+            Dim empty As New Point(5, form.TreeView2.Height - 5)
+            Assert.False(Utils.IsClickOnText(form.TreeView2, studio, empty))
+            Assert.True(Utils.IsClickOnText(form.TreeView2, studio, New Point(studio.Bounds.X + 2, studio.Bounds.Y + 2)))
+            Raise(form.TreeView2, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, empty.X, empty.Y, 0))
+            For Each key In {Keys.Control Or Keys.V, Keys.OemMinus, Keys.Oemplus}
+                Raise(form.TreeView2, "OnKeyDown", New KeyEventArgs(key))
+            Next
             KeyOn(form, group, Keys.Control Or Keys.V)
             Assert.Equal("239.192.0.101", CType(group.Nodes(0), DeviceNode).mcast)
             Assert.Equal(2, studio.Nodes.Count)

@@ -82,14 +82,16 @@ Public Class config
     End Function
 
     ''' <summary>
-    ''' Overwrites the target file. A failure part way through is swallowed.
+    ''' Overwrites the target file. A failure part way through closes the file and is told to the
+    ''' user.
     ''' </summary>
     Public Shared Sub ExportNodes(ByVal tv As TreeView, ByVal form As Form, Optional ByVal savelocation As String = "")
+        Dim xr As XmlTextWriter = Nothing
         Try
             If savelocation = "" Then
                 savelocation = My.Application.Info.DirectoryPath & "\config.xml"
             End If
-            Dim xr As New XmlTextWriter(savelocation, System.Text.Encoding.UTF8)
+            xr = New XmlTextWriter(savelocation, System.Text.Encoding.UTF8)
             xr.WriteStartDocument()
 
             xr.WriteStartElement("nodes")
@@ -128,6 +130,8 @@ Public Class config
             xr.WriteEndElement()
             xr.Close()
         Catch ex As Exception
+            If xr IsNot Nothing Then xr.Close()
+            MessageBox.Show(ex.Message, "Failed to save user sources", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

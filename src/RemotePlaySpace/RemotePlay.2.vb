@@ -175,10 +175,9 @@ Partial Public Class RemotePlay
 
     End Sub
     ''' <summary>
-    ''' stopbutton.Click is also handled by stopbuttonlabel_Click, so one click on that control runs
-    ''' both handlers.
+    ''' The stop button is not handled here: stopbuttonlabel_Click alone stops.
     ''' </summary>
-    Private Sub Button14_Click_1(sender As System.Object, e As System.EventArgs) Handles playlabelbutton.Click, playbutton.Click, stopbutton.Click
+    Private Sub Button14_Click_1(sender As System.Object, e As System.EventArgs) Handles playlabelbutton.Click, playbutton.Click
         pressplay2("", "", 0)
     End Sub
 
@@ -212,7 +211,9 @@ Partial Public Class RemotePlay
                 If source = "" Then
                     UpdateText(playlabelbutton, "PLAY")
                     UpdateIcon(playicon, My.Resources.glyphicons_174_play_white)
-                    _waveOut.Pause()
+                    ' Before the first timer tick the output is not built yet, and there is nothing
+                    ' to pause.
+                    If _waveOut IsNot Nothing Then _waveOut.Pause()
                     PlayBackState.State = StreamingPlayBackState.b.Paused
                 Else
                     pressPlay(source, site, mode)
@@ -654,13 +655,14 @@ Partial Public Class RemotePlay
 
     ''' <summary>
     ''' A left press within 5 px of the right or bottom edge of the status strip starts a native
-    ''' resize. The bottom-right corner uses HTBOTTOMRIGHT.
+    ''' resize. The bottom-right corner uses HTBOTTOMRIGHT, the rest of the right edge HTRIGHT and of
+    ''' the bottom edge HTBOTTOM.
     ''' </summary>
     Private Sub StatusStrip1_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles StatusStrip1.MouseDown
         If WindowState <> FormWindowState.Maximized Then
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 Me.Capture = False : Dim s As Cursor = Cursors.Arrow
-                Dim funct As New IntPtr(Bottom)
+                Dim funct As New IntPtr(If(e.X >= StatusStrip1.Width - 5, HTRIGHT, HTBOTTOM))
                 If e.X = StatusStrip1.Width - 1 Or e.X = StatusStrip1.Width - 2 Or e.X = StatusStrip1.Width - 3 Or e.X = StatusStrip1.Width - 4 Or e.X = StatusStrip1.Width - 5 Or e.Y = StatusStrip1.Height - 1 Or e.Y = StatusStrip1.Height - 2 Or e.Y = StatusStrip1.Height - 3 Or e.Y = StatusStrip1.Height - 4 Or e.Y = StatusStrip1.Height - 5 Then
                     Select Case e.X
                         Case StatusStrip1.Width - 5 To StatusStrip1.Width - 1

@@ -32,6 +32,8 @@ Partial Public Class RemotePlay
 
     Public Const WM_NCLBUTTONDOWN As Integer = &HA1
     Public Const HTBOTTOMRIGHT As Integer = 17
+    Public Const HTRIGHT As Integer = 11
+    Public Const HTBOTTOM As Integer = 15
     Private _waveOut As WaveOut
     Private _playBuffer As BufferedWaveProvider
     Private rawSrc1 As BufferedWaveProvider
@@ -133,7 +135,9 @@ Partial Public Class RemotePlay
 
     Private Sub PasteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem10.Click
         Dim aNewParentNode As DeviceNode = CType(TryCast(TryCast(sender, ToolStripMenuItem).Owner, CCContextMenu).Devicenode, DeviceNode)
-        ' Nodes are added under the node the context menu was opened on.
+        ' Nodes are added under the node the context menu was opened on. After a press on empty
+        ' space there is none, and the stored nodes wait for the next paste.
+        If aNewParentNode Is Nothing Then Exit Sub
         For Each nodeMoved As DeviceNode In copycut
             aNewParentNode.Nodes.Add(nodeMoved)
         Next
@@ -349,7 +353,9 @@ Partial Public Class RemotePlay
     End Sub
     Private Sub CollapseAllToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CollapseAllToolStripMenuItem.Click
 
-        ' Only the node and its direct children are collapsed. Deeper levels keep their state.
+        ' Only the node and its direct children are collapsed. Deeper levels keep their state. A
+        ' key pressed after a press on empty space has no node to act on.
+        If CCMulti.Devicenode Is Nothing Then Exit Sub
         For Each node As DeviceNode In TryCast(CCMulti.Devicenode, DeviceNode).Nodes
             node.Collapse()
         Next
@@ -360,6 +366,7 @@ Partial Public Class RemotePlay
     Private Sub ExpandAllToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExpandAllToolStripMenuItem.Click
 
         ' Only the node and its direct children are expanded.
+        If CCMulti.Devicenode Is Nothing Then Exit Sub
         For Each node As DeviceNode In TryCast(CCMulti.Devicenode, DeviceNode).Nodes
             node.Expand()
         Next

@@ -38,8 +38,8 @@ Inherits Form
             Dim waveformat1 As WaveFormat = New WaveFormat(48000, 16, 2)
             ' 48 kHz, 16-bit stereo is 192,000 bytes per second, so 20 seconds holds 3,840,000
             ' bytes. Once the buffer is full, further samples are dropped rather than raising an
-            ' error.
-            rawSrc1 = New BufferedWaveProvider(waveformat1) With {.BufferDuration = TimeSpan.FromSeconds(20), .DiscardOnBufferOverflow = True}
+            ' error. A read gives only the samples buffered, with no silence padded after them.
+            rawSrc1 = New BufferedWaveProvider(waveformat1) With {.BufferDuration = TimeSpan.FromSeconds(20), .DiscardOnBufferOverflow = True, .ReadFully = False}
             ' Chain is rawSrc1, then sampleChannel (pre-volume peaks), then postVolumeMeter
             ' (post-volume peaks). Reads pulled through the end of the chain raise both meter
             ' events.
@@ -417,7 +417,9 @@ Inherits Form
                 Next
             End If
         Catch ex As Exception
-            MsgBox("")
+            ' A subtree that failed part way is still drawn, and the user is told why.
+            TreeView1.EndUpdate()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -723,18 +725,23 @@ Inherits Form
                     gotPacket = True
                 End If
 
-                If _playBuffer IsNot Nothing Then
-                    _playBuffer.AddSamples(raw, 0, outLength) 'most likely source of latency
+                ' StopPlayback may release the output meanwhile on the UI thread, so each is read
+                ' once here.
+                Dim playBuffer As BufferedWaveProvider = _playBuffer
+                If playBuffer IsNot Nothing Then
+                    playBuffer.AddSamples(raw, 0, outLength) 'most likely source of latency
                 End If
 
-                If _waveOut IsNot Nothing Then
+                Dim waveOut As WaveOut = _waveOut
+                If waveOut IsNot Nothing Then
                     ' Decoded audio reaches the metering chain, and packetcount grows, only while
                     ' output is actually playing.
-                    If _waveOut.PlaybackState = NAudio.Wave.PlaybackState.Playing Then
+                    If waveOut.PlaybackState = NAudio.Wave.PlaybackState.Playing Then
                         rawSrc1.AddSamples(raw, 0, outLength)
                         Dim meteringbuffer(0 To outLength) As Single
                         ' These reads pull samples through the chain so the meter events fire, and
-                        ' those events run on this thread.
+                        ' those events run on this thread. The first takes all the packet's samples
+                        ' (outLength bytes hold outLength / 2 of them); the second finds none left.
                         postVolumeMeter.Read(meteringbuffer, 0, outLength)
                         sampleChannel.Read(meteringbuffer, 0, outLength)
                         packetcount += 1
