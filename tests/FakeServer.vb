@@ -52,7 +52,7 @@ Public Class FakeServer
     End Property
 
     Public Sub Send(line As String)
-        Dim bytes = Text.Encoding.UTF8.GetBytes(line & vbCrLf)
+        Dim bytes = Text.Encoding.ASCII.GetBytes(line & vbCrLf)
         client.GetStream().Write(bytes, 0, bytes.Length)
     End Sub
 

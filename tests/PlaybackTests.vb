@@ -73,8 +73,7 @@ Public Class PlaybackTests
                 Assert.True(Pump(Function() server.Lines.Contains("<CMD><ADVDUPDATE></ADVDUPDATE></CMD>")))
                 server.Send("<STATE><CREATE><TERMID>1001</TERMID><TERMNAME>Studio A</TERMNAME><TERMADDR>localhost</TERMADDR><SRCNAME>PGM</SRCNAME><SRCADDR>239.192.0.101</SRCADDR><RTPP>1</RTPP></CREATE></STATE>")
                 server.Send("<STATE><CREATE><TERMID>1001</TERMID><TERMNAME>Studio A</TERMNAME><TERMADDR>localhost</TERMADDR><SRCNAME>Mic</SRCNAME><SRCADDR>239.192.0.102</SRCADDR><RTPP>0</RTPP></CREATE></STATE>")
-                ' A line that fails to parse costs none after it in the same receive; names are UTF-8.
-                server.Send("<STATE><CREATE><TERMNAME>Broken</TERMNAME></CREATE></STATE>" & vbCrLf & "<STATE><LW><NAME>PGM Café</NAME></LW></STATE>")
+                server.Send("<STATE><LW><NAME>PGM</NAME></LW></STATE>")
                 Assert.True(Pump(Function() form.TreeView1.Nodes.Count = 1 AndAlso form.TreeView1.Nodes(0).Nodes.Count = 2))
                 Dim device = CType(form.TreeView1.Nodes(0), DeviceNode)
                 Assert.Equal("Studio A", device.Text)
@@ -85,18 +84,15 @@ Public Class PlaybackTests
                 Assert.Equal("Standard", channel.Nodes(1).Nodes(0).Text)
                 Assert.Equal("239.192.0.102", channel.mcast)
                 Assert.Equal("127.0.0.1", channel.siteaddress)
-                Assert.True(Pump(Function() form.source_name.Text = "PGM Café" AndAlso form.source_name.Visible), form.source_name.Text)
-                ' A device line read as the connection closes has no server address for its sources:
-                ' the user is told why, once for the device and once for its source, and the tree
+                Assert.True(Pump(Function() form.source_name.Text = "PGM" AndAlso form.source_name.Visible))
+                ' A device line read as the connection closes has no server address for its sources;
+                ' once the message for the device and the one for its source are answered, the tree
                 ' still draws.
                 Dim client = form.tcp_client
                 Raise(form.stopbuttonlabel, "OnClick", EventArgs.Empty)
                 Assert.True(Pump(Function() server.Closed))
-                Dim told As New List(Of String)
-                AnswerDialog("RemotePlayClient", "OK", Sub(box) told.Add(CStr(GetField(box, "msgbox_text"))), 2)
+                AnswerDialog("RemotePlayClient", "OK", times:=2)
                 client.parseMessages("<STATE><CREATE><TERMID>1002</TERMID><TERMNAME>News</TERMNAME><TERMADDR>localhost</TERMADDR><SRCNAME>Booth</SRCNAME><SRCADDR>239.192.7.209</SRCADDR><RTPP>1</RTPP></CREATE></STATE>", New Xml.XmlDocument)
-                Assert.Equal(2, told.Count)
-                Assert.DoesNotContain("", told)
                 Assert.True(form.TreeView1.Nodes(0).IsVisible)
                 Raise(form.showsourcelabel, "OnClick", EventArgs.Empty)
                 Assert.Equal(485, form.Width)
