@@ -192,7 +192,7 @@ Public Class PlaybackTests
                 Assert.Equal("PAUSE", form.playlabelbutton.Text)
                 Assert.True(Pump(Function() form.ToolStripStatusLabel1.Text = "Playing"))
                 ' Each packet's samples reach the meters once: a notification every 4800 stereo
-                ' frames is one every ten 20 ms packets here, as the buffer reads them.
+                ' frames is one every five 20 ms packets.
                 Dim notifications = 0
                 AddHandler CType(GetField(form, "sampleChannel"), SampleProviders.SampleChannel).PreVolumeMeter, Sub() Threading.Interlocked.Increment(notifications)
                 Dim metered = Function() CInt(GetField(form, "packetcount"))
@@ -201,7 +201,7 @@ Public Class PlaybackTests
                                      FakeServer.SendTone(udpPort)
                                      Return metered() >= first + 40
                                  End Function))
-                Assert.InRange(notifications, 3, (metered() - first) \ 10 + 1)
+                Assert.InRange(notifications, 7, (metered() - first) \ 5 + 1)
                 ' The slider is decibels below its top: 20 steps down is a tenth of the amplitude.
                 form.TrackBar1.Value = form.TrackBar1.MaxValue - 20
                 Assert.Equal(0.1F, CType(GetField(form, "volumeProvider"), VolumeWaveProvider16).Volume, 3)

@@ -442,7 +442,7 @@ Inherits Form
     End Sub
     Private Sub StartDecoding()
 
-        _decoder = OpusDecoder.Create(48000, 1) 'you may need to vary the 2nd parameter here between 1 and 2 to match your input data (mono/stereo)
+        _decoder = OpusDecoder.Create(48000, 2) 'stereo, as the buffers it fills are; a mono stream is decoded to both channels
         ' Integer.Parse throws if the udpportrx setting is not a whole number.
         endPoint = New IPEndPoint(IPAddress.Any, Integer.Parse(My.Settings.udpportrx))
 
