@@ -1,7 +1,6 @@
 Imports System
 Imports Microsoft.VisualBasic
 Imports System.Net.Sockets
-Imports OpusWrapper
 Imports System.Net
 Imports System.Net.IPAddress
 Imports System.Text.RegularExpressions

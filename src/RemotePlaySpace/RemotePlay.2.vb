@@ -1,4 +1,3 @@
-Imports gTrackBarControl
 Imports System.IO
 Imports System.Threading
 Imports Microsoft.VisualBasic.PowerPacks

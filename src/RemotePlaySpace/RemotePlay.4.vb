@@ -1,8 +1,6 @@
 Imports System.Net.Sockets
 Imports System.Net
-Imports RemotePlay.Common.Utils
 Imports System.Net.Security
-Imports MulticastReceiver
 Imports NAudio.Dsp
 Imports System.Runtime.InteropServices
 Imports System.Threading
