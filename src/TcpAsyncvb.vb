@@ -129,7 +129,7 @@ Public Class TcpAsyncvb
         End Try
     End Sub
 
-    Public Sub OnRecievedData(ar As IAsyncResult)
+    Public Sub OnReceivedData(ar As IAsyncResult)
         Dim cm As ConnectMode = TryCast(ar.AsyncState, ConnectMode)
 
         Try
@@ -160,7 +160,7 @@ Public Class TcpAsyncvb
 
                 ' The next receive is started only after the whole chunk is parsed, so chunks are
                 ' handled one at a time and in order.
-                SetupRecieveCallback(cm)
+                SetupReceiveCallback(cm)
             Else
                 ' Zero bytes means the server closed the connection.
                 cm.sock.Shutdown(SocketShutdown.Both)
@@ -299,9 +299,9 @@ Public Class TcpAsyncvb
 
     End Function
 
-    Public Sub SetupRecieveCallback(sock As ConnectMode)
+    Public Sub SetupReceiveCallback(sock As ConnectMode)
         Try
-            sock.sock.BeginReceive(Me.byteData, 0, Me.byteData.Length, SocketFlags.None, New AsyncCallback(AddressOf OnRecievedData), Me._connectmode)
+            sock.sock.BeginReceive(Me.byteData, 0, Me.byteData.Length, SocketFlags.None, New AsyncCallback(AddressOf OnReceivedData), Me._connectmode)
         Catch ex As Exception
         End Try
     End Sub
@@ -317,7 +317,7 @@ Public Class TcpAsyncvb
             If cm.sock.Connected Then
 
                 ' Receiving starts before the commands below, so replies aren't missed.
-                Me.SetupRecieveCallback(cm)
+                Me.SetupReceiveCallback(cm)
 
                 Me.SendMessage("<CMD><ENCODER><MODE>1</MODE><PORT>" + CStr(My.Settings.udpportrx) + "</PORT></ENCODER></CMD>" + vbCrLf)
                 Me.SendMessage("<CMD><BITRATE>" + (CDbl(My.Settings.bitrate) * 1000).ToString + "</BITRATE></CMD>" + vbCrLf)

@@ -11,7 +11,7 @@ Partial Class RemotePlay
     Friend WithEvents OptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents AudioRecieveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AudioReceiveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ClientPanel As System.Windows.Forms.Panel
     Friend WithEvents livewiresourcenumber As System.Windows.Forms.NumericUpDown
     Friend WithEvents WaveformPainter2 As NAudio.Gui.WaveformPainter
@@ -73,15 +73,15 @@ Partial Class RemotePlay
         Me.serverlist5 = New System.Windows.Forms.ToolStripMenuItem()
         Me.serverlist6 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem12 = New System.Windows.Forms.ToolStripSeparator()
-        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SaveUserSourcesToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ExportToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ImportToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OptionsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.AudioRecieveToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AudioReceiveToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.DecodingToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.BasicToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AdvancedToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.VIewToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ViewToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ShowBufferToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ShowDBToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.HelpToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -136,9 +136,9 @@ Partial Class RemotePlay
         Me.CCMulti = New RemotePlayClient.RemotePlaySpace.CCContextMenu()
         Me.AddNewGroupToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem()
         Me.EditNodeIconToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem9 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem10 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.CutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.CopyToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.PasteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.DeleteNodeToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.RenameNameToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.CollapseAllToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -168,7 +168,7 @@ Partial Class RemotePlay
         'MenuStrip1
         '
         Me.MenuStrip1.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(245, Byte), Integer), CType(CType(245, Byte), Integer))
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileToolStripMenuItem, Me.OptionsToolStripMenuItem, Me.VIewToolStripMenuItem, Me.HelpToolStripMenuItem})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileToolStripMenuItem, Me.OptionsToolStripMenuItem, Me.ViewToolStripMenuItem, Me.HelpToolStripMenuItem})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(485, 24)
@@ -177,7 +177,7 @@ Partial Class RemotePlay
         '
         'FileToolStripMenuItem
         '
-        Me.FileToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ConnectToServerToolStripMenuItem, Me.ToolStripMenuItem12, Me.ToolStripMenuItem2, Me.ExportToolStripMenuItem, Me.ImportToolStripMenuItem})
+        Me.FileToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ConnectToServerToolStripMenuItem, Me.ToolStripMenuItem12, Me.SaveUserSourcesToolStripMenuItem, Me.ExportToolStripMenuItem, Me.ImportToolStripMenuItem})
         Me.FileToolStripMenuItem.Name = "FileToolStripMenuItem"
         Me.FileToolStripMenuItem.Size = New System.Drawing.Size(37, 20)
         Me.FileToolStripMenuItem.Text = "File"
@@ -246,11 +246,11 @@ Partial Class RemotePlay
         Me.ToolStripMenuItem12.Name = "ToolStripMenuItem12"
         Me.ToolStripMenuItem12.Size = New System.Drawing.Size(177, 6)
         '
-        'ToolStripMenuItem2
+        'SaveUserSourcesToolStripMenuItem
         '
-        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
-        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(180, 22)
-        Me.ToolStripMenuItem2.Text = "Save User Sources"
+        Me.SaveUserSourcesToolStripMenuItem.Name = "SaveUserSourcesToolStripMenuItem"
+        Me.SaveUserSourcesToolStripMenuItem.Size = New System.Drawing.Size(180, 22)
+        Me.SaveUserSourcesToolStripMenuItem.Text = "Save User Sources"
         '
         'ExportToolStripMenuItem
         '
@@ -266,16 +266,16 @@ Partial Class RemotePlay
         '
         'OptionsToolStripMenuItem
         '
-        Me.OptionsToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AudioRecieveToolStripMenuItem, Me.DecodingToolStripMenuItem, Me.BasicToolStripMenuItem, Me.AdvancedToolStripMenuItem})
+        Me.OptionsToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AudioReceiveToolStripMenuItem, Me.DecodingToolStripMenuItem, Me.BasicToolStripMenuItem, Me.AdvancedToolStripMenuItem})
         Me.OptionsToolStripMenuItem.Name = "OptionsToolStripMenuItem"
         Me.OptionsToolStripMenuItem.Size = New System.Drawing.Size(61, 20)
         Me.OptionsToolStripMenuItem.Text = "Options"
         '
-        'AudioRecieveToolStripMenuItem
+        'AudioReceiveToolStripMenuItem
         '
-        Me.AudioRecieveToolStripMenuItem.Name = "AudioRecieveToolStripMenuItem"
-        Me.AudioRecieveToolStripMenuItem.Size = New System.Drawing.Size(180, 22)
-        Me.AudioRecieveToolStripMenuItem.Text = "Audio Receive"
+        Me.AudioReceiveToolStripMenuItem.Name = "AudioReceiveToolStripMenuItem"
+        Me.AudioReceiveToolStripMenuItem.Size = New System.Drawing.Size(180, 22)
+        Me.AudioReceiveToolStripMenuItem.Text = "Audio Receive"
         '
         'DecodingToolStripMenuItem
         '
@@ -295,12 +295,12 @@ Partial Class RemotePlay
         Me.AdvancedToolStripMenuItem.Size = New System.Drawing.Size(180, 22)
         Me.AdvancedToolStripMenuItem.Text = "Advanced"
         '
-        'VIewToolStripMenuItem
+        'ViewToolStripMenuItem
         '
-        Me.VIewToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ShowBufferToolStripMenuItem, Me.ShowDBToolStripMenuItem})
-        Me.VIewToolStripMenuItem.Name = "VIewToolStripMenuItem"
-        Me.VIewToolStripMenuItem.Size = New System.Drawing.Size(44, 20)
-        Me.VIewToolStripMenuItem.Text = "View"
+        Me.ViewToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ShowBufferToolStripMenuItem, Me.ShowDBToolStripMenuItem})
+        Me.ViewToolStripMenuItem.Name = "ViewToolStripMenuItem"
+        Me.ViewToolStripMenuItem.Size = New System.Drawing.Size(44, 20)
+        Me.ViewToolStripMenuItem.Text = "View"
         '
         'ShowBufferToolStripMenuItem
         '
@@ -781,7 +781,7 @@ Partial Class RemotePlay
         '
         'CCMulti
         '
-        Me.CCMulti.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AddNewGroupToolStripMenuItem3, Me.EditNodeIconToolStripMenuItem2, Me.ToolStripMenuItem1, Me.ToolStripMenuItem9, Me.ToolStripMenuItem10, Me.DeleteNodeToolStripMenuItem1, Me.RenameNameToolStripMenuItem, Me.CollapseAllToolStripMenuItem, Me.ExpandAllToolStripMenuItem, Me.ToolStripMenuItem5, Me.LaunchBrowserToolStripMenuItem})
+        Me.CCMulti.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AddNewGroupToolStripMenuItem3, Me.EditNodeIconToolStripMenuItem2, Me.CutToolStripMenuItem, Me.CopyToolStripMenuItem, Me.PasteToolStripMenuItem, Me.DeleteNodeToolStripMenuItem1, Me.RenameNameToolStripMenuItem, Me.CollapseAllToolStripMenuItem, Me.ExpandAllToolStripMenuItem, Me.ToolStripMenuItem5, Me.LaunchBrowserToolStripMenuItem})
         Me.CCMulti.Name = "CCMulti"
         Me.CCMulti.Size = New System.Drawing.Size(181, 230)
         '
@@ -800,29 +800,29 @@ Partial Class RemotePlay
         Me.EditNodeIconToolStripMenuItem2.Size = New System.Drawing.Size(180, 22)
         Me.EditNodeIconToolStripMenuItem2.Text = "Edit Node Icon"
         '
-        'ToolStripMenuItem1
+        'CutToolStripMenuItem
         '
-        Me.ToolStripMenuItem1.Image = Global.RemotePlayClient.My.Resources.Resources.glyphicons_599_scissors_alt
-        Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
-        Me.ToolStripMenuItem1.ShortcutKeyDisplayString = "Ctrl+X"
-        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(180, 22)
-        Me.ToolStripMenuItem1.Text = "Cut"
+        Me.CutToolStripMenuItem.Image = Global.RemotePlayClient.My.Resources.Resources.glyphicons_599_scissors_alt
+        Me.CutToolStripMenuItem.Name = "CutToolStripMenuItem"
+        Me.CutToolStripMenuItem.ShortcutKeyDisplayString = "Ctrl+X"
+        Me.CutToolStripMenuItem.Size = New System.Drawing.Size(180, 22)
+        Me.CutToolStripMenuItem.Text = "Cut"
         '
-        'ToolStripMenuItem9
+        'CopyToolStripMenuItem
         '
-        Me.ToolStripMenuItem9.Image = Global.RemotePlayClient.My.Resources.Resources.glyphicons_512_copy
-        Me.ToolStripMenuItem9.Name = "ToolStripMenuItem9"
-        Me.ToolStripMenuItem9.ShortcutKeyDisplayString = "Ctrl+C"
-        Me.ToolStripMenuItem9.Size = New System.Drawing.Size(180, 22)
-        Me.ToolStripMenuItem9.Text = "Copy"
+        Me.CopyToolStripMenuItem.Image = Global.RemotePlayClient.My.Resources.Resources.glyphicons_512_copy
+        Me.CopyToolStripMenuItem.Name = "CopyToolStripMenuItem"
+        Me.CopyToolStripMenuItem.ShortcutKeyDisplayString = "Ctrl+C"
+        Me.CopyToolStripMenuItem.Size = New System.Drawing.Size(180, 22)
+        Me.CopyToolStripMenuItem.Text = "Copy"
         '
-        'ToolStripMenuItem10
+        'PasteToolStripMenuItem
         '
-        Me.ToolStripMenuItem10.Image = Global.RemotePlayClient.My.Resources.Resources.glyphicons_513_paste
-        Me.ToolStripMenuItem10.Name = "ToolStripMenuItem10"
-        Me.ToolStripMenuItem10.ShortcutKeyDisplayString = "Ctrl+V"
-        Me.ToolStripMenuItem10.Size = New System.Drawing.Size(180, 22)
-        Me.ToolStripMenuItem10.Text = "Paste"
+        Me.PasteToolStripMenuItem.Image = Global.RemotePlayClient.My.Resources.Resources.glyphicons_513_paste
+        Me.PasteToolStripMenuItem.Name = "PasteToolStripMenuItem"
+        Me.PasteToolStripMenuItem.ShortcutKeyDisplayString = "Ctrl+V"
+        Me.PasteToolStripMenuItem.Size = New System.Drawing.Size(180, 22)
+        Me.PasteToolStripMenuItem.Text = "Paste"
         '
         'DeleteNodeToolStripMenuItem1
         '

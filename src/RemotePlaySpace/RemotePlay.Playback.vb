@@ -104,7 +104,7 @@ Partial Public Class RemotePlay
             Exit Sub
         End If
 
-        ' Resetting the caption to PLAY sends the next press down the start path of pressplay2.
+        ' Resetting the caption to PLAY sends the next press down the start path of pressPlayButton.
         UpdateText(playlabelbutton, "PLAY")
         UpdateIcon(playicon, My.Resources.glyphicons_174_play_white)
         UpdateStatusText(StatusStrip1, "Not Connected", "connect_status")
@@ -129,7 +129,7 @@ Partial Public Class RemotePlay
         StopDecoding()
     End Sub
 
-    Private Sub AudioRecieveToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AudioRecieveToolStripMenuItem.Click
+    Private Sub AudioReceiveToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AudioReceiveToolStripMenuItem.Click
         settings.StartPosition = FormStartPosition.CenterParent
         settings.Show()
     End Sub
@@ -168,7 +168,7 @@ Partial Public Class RemotePlay
     Private Sub TreeView1_NodeMouseDoubleClick(sender As Object, e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeView1.NodeMouseDoubleClick
         If tcp_client.clientSocket.Connected = True Then
             If e.Node.Level > 0 Then
-                pressplay2(TryCast(e.Node, DeviceNode).mcast, TryCast(e.Node, DeviceNode).siteaddress, 0)
+                pressPlayButton(TryCast(e.Node, DeviceNode).mcast, TryCast(e.Node, DeviceNode).siteaddress, 0)
             End If
         End If
 
@@ -176,8 +176,8 @@ Partial Public Class RemotePlay
     ''' <summary>
     ''' The stop button is not handled here: stopbuttonlabel_Click alone stops.
     ''' </summary>
-    Private Sub Button14_Click_1(sender As System.Object, e As System.EventArgs) Handles playlabelbutton.Click, playbutton.Click
-        pressplay2("", "", 0)
+    Private Sub playbutton_Click(sender As System.Object, e As System.EventArgs) Handles playlabelbutton.Click, playbutton.Click
+        pressPlayButton("", "", 0)
     End Sub
 
     ''' <summary>
@@ -185,18 +185,18 @@ Partial Public Class RemotePlay
     ''' starts from Stopped or resumes from Paused. Otherwise an empty source pauses output, and a
     ''' non-empty source switches the stream without pausing.
     ''' </summary>
-    Private Sub pressplay2(Optional ByVal source As String = "", Optional ByVal site As String = "", Optional ByVal mode As Integer = 0)
+    Private Sub pressPlayButton(Optional ByVal source As String = "", Optional ByVal site As String = "", Optional ByVal mode As Integer = 0)
         If playlabelbutton.Text.ToLower = "play" Then
-            If PlayBackState.State = StreamingPlayBackState.b.Stopped Then
+            If PlayBackState.State = StreamingPlayBackState.PlayState.Stopped Then
 
-                PlayBackState.State = StreamingPlayBackState.b.Buffering
+                PlayBackState.State = StreamingPlayBackState.PlayState.Buffering
                 pressPlay(source, site, mode)
                 UpdateText(playlabelbutton, "PAUSE")
                 UpdateIcon(playicon, My.Resources.glyphicons_175_pause_white)
                 Timer1.Enabled = True
 
-            ElseIf PlayBackState.State = StreamingPlayBackState.b.Paused Then
-                PlayBackState.State = StreamingPlayBackState.b.Buffering
+            ElseIf PlayBackState.State = StreamingPlayBackState.PlayState.Paused Then
+                PlayBackState.State = StreamingPlayBackState.PlayState.Buffering
                 ' Resuming from Paused without a source only lets the timer restart output. It
                 ' does not reconnect or change the stream.
                 If source <> "" Then
@@ -206,19 +206,19 @@ Partial Public Class RemotePlay
                 UpdateIcon(playicon, My.Resources.glyphicons_175_pause_white)
             End If
         Else
-            If PlayBackState.State = StreamingPlayBackState.b.Playing OrElse PlayBackState.State = StreamingPlayBackState.b.Buffering Then
+            If PlayBackState.State = StreamingPlayBackState.PlayState.Playing OrElse PlayBackState.State = StreamingPlayBackState.PlayState.Buffering Then
                 If source = "" Then
                     UpdateText(playlabelbutton, "PLAY")
                     UpdateIcon(playicon, My.Resources.glyphicons_174_play_white)
                     ' Before the first timer tick the output is not built yet, and there is nothing
                     ' to pause.
                     If _waveOut IsNot Nothing Then _waveOut.Pause()
-                    PlayBackState.State = StreamingPlayBackState.b.Paused
+                    PlayBackState.State = StreamingPlayBackState.PlayState.Paused
                 Else
                     pressPlay(source, site, mode)
                 End If
             Else
-                PlayBackState.State = StreamingPlayBackState.b.Buffering
+                PlayBackState.State = StreamingPlayBackState.PlayState.Buffering
                 pressPlay(source, site, mode)
                 UpdateText(playlabelbutton, "PAUSE")
                 UpdateIcon(playicon, My.Resources.glyphicons_175_pause_white)
@@ -232,11 +232,11 @@ Partial Public Class RemotePlay
 
 
     Private Sub StopPlayback()
-        If Not PlayBackState.State = StreamingPlayBackState.b.Stopped Then
+        If Not PlayBackState.State = StreamingPlayBackState.PlayState.Stopped Then
             UpdateText(playlabelbutton, "PLAY")
             UpdateIcon(playicon, My.Resources.glyphicons_174_play_white)
             ChangeVisibility(source_name, False)
-            PlayBackState.State = StreamingPlayBackState.b.Stopped
+            PlayBackState.State = StreamingPlayBackState.PlayState.Stopped
             If _waveOut IsNot Nothing Then
                 _waveOut.Stop()
                 _waveOut.Dispose()
@@ -259,7 +259,7 @@ Partial Public Class RemotePlay
     ''' </summary>
     Private Sub Timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer1.Tick
         Timer1.Stop()
-        If Not PlayBackState.State = StreamingPlayBackState.b.Stopped Then
+        If Not PlayBackState.State = StreamingPlayBackState.PlayState.Stopped Then
 
             ' The output chain is built lazily on the first tick after play: a 20 s buffer of 48
             ' kHz, 16-bit stereo PCM that drops new data when full, behind a volume stage and a
@@ -279,12 +279,12 @@ Partial Public Class RemotePlay
                 Dim temp As Double = _playBuffer.BufferedDuration.TotalMilliseconds
                 progressBarBuffer.Value = temp
                 buffersize.Text = _playBuffer.BufferedDuration.TotalSeconds & " s"
-                If (temp < 0.4 AndAlso PlayBackState.State = StreamingPlayBackState.b.Playing) And My.Settings.requireminbuffer = True Then
-                    PlayBackState.State = StreamingPlayBackState.b.Buffering
+                If (temp < 0.4 AndAlso PlayBackState.State = StreamingPlayBackState.PlayState.Playing) And My.Settings.requireminbuffer = True Then
+                    PlayBackState.State = StreamingPlayBackState.PlayState.Buffering
                     _waveOut.Pause()
-                ElseIf (temp > My.Settings.minbuffer Or My.Settings.requireminbuffer = False) AndAlso PlayBackState.State = StreamingPlayBackState.b.Buffering Then
+                ElseIf (temp > My.Settings.minbuffer Or My.Settings.requireminbuffer = False) AndAlso PlayBackState.State = StreamingPlayBackState.PlayState.Buffering Then
                     _waveOut.Play()
-                    PlayBackState.State = StreamingPlayBackState.b.Playing
+                    PlayBackState.State = StreamingPlayBackState.PlayState.Playing
 
                 End If
             End If
@@ -293,7 +293,7 @@ Partial Public Class RemotePlay
         Timer1.Start()
     End Sub
 
-    Private Sub clearBuffewr()
+    Private Sub clearBuffer()
 
     End Sub
 
@@ -336,29 +336,29 @@ Partial Public Class RemotePlay
         If tcp_client Is Nothing Then
 
             clientobject = New ClientServerObject(server, Me) With {.mode = mode}
-            TcpClient = New Thread(AddressOf ClientBegin)
-            TcpClient.Start(clientobject)
+            tcpThread = New Thread(AddressOf ClientBegin)
+            tcpThread.Start(clientobject)
 
         ElseIf Not tcp_client.clientSocket.Connected Then
 
             clientobject = New ClientServerObject(server, Me) With {.mode = mode}
-            TcpClient = New Thread(AddressOf ClientBegin)
-            TcpClient.Start(clientobject)
+            tcpThread = New Thread(AddressOf ClientBegin)
+            tcpThread.Start(clientobject)
             tcp_client.LivewireSource = source
 
         ElseIf clientobject.ip <> server Then
 
             disconnectlabel_Click(Me, New EventArgs)
             Thread.Sleep(1500)
-            pressplay2(source, server, mode)
+            pressPlayButton(source, server, mode)
 
 
-            PlayBackState.State = StreamingPlayBackState.b.Playing
+            PlayBackState.State = StreamingPlayBackState.PlayState.Playing
         Else
             tcp_client.LivewireSource = source
 
-            If playlabelbutton.Text.ToLower = "play" AndAlso Not PlayBackState.State = StreamingPlayBackState.b.Playing Then
-                PlayBackState.State = StreamingPlayBackState.b.Buffering
+            If playlabelbutton.Text.ToLower = "play" AndAlso Not PlayBackState.State = StreamingPlayBackState.PlayState.Playing Then
+                PlayBackState.State = StreamingPlayBackState.PlayState.Buffering
                 playlabelbutton.Text = "Pause"
                 playicon.Image = My.Resources.glyphicons_175_pause_white
                 Timer1.Enabled = True
@@ -450,7 +450,7 @@ Partial Public Class RemotePlay
 
     ''' <summary>
     ''' The form is widened or narrowed, and the minimize and close boxes are moved back to the
-    ''' right edge. With no client or no live socket, opening the panel connects through pressplay2
+    ''' right edge. With no client or no live socket, opening the panel connects through pressPlayButton
     ''' with mode 1, unlike the mode 0 used for playback clicks.
     ''' </summary>
     Private Sub showsourcebutton_Click(sender As System.Object, e As System.EventArgs) Handles showsourcebutton.Click, showsourcelabel.Click
@@ -471,12 +471,12 @@ Partial Public Class RemotePlay
                             tcp_client.SendMessage("<CMD><ADVDUPDATETERM>" & TryCast(UpdateDevice.Devicenode, DeviceNode).termid & "</ADVDUPDATETERM></CMD>" & vbCrLf)
                         End If
                     Else
-                        pressplay2(Common.ToLivewireAddress(Convert.ToInt32(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 1)
+                        pressPlayButton(Common.ToLivewireAddress(Convert.ToInt32(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 1)
 
                     End If
                 End If
             Else
-                pressplay2(Common.ToLivewireAddress(Convert.ToInt32(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 1)
+                pressPlayButton(Common.ToLivewireAddress(Convert.ToInt32(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 1)
             End If
 
         Else
@@ -600,12 +600,12 @@ Partial Public Class RemotePlay
     ''' </summary>
     Private Sub showuserbutton_Click(sender As System.Object, e As System.EventArgs) Handles showuserlabel.Click, showuserbutton.Click
         If showuserlabel.Text = "Show User Sources" Then
-            Me.Height = formheigt
+            Me.Height = formheight
 
 
             showuserlabel.Text = "Hide User Sources"
         Else
-            formheigt = Me.Height
+            formheight = Me.Height
             Me.Height = 380
             showuserlabel.Text = "Show User Sources"
         End If
@@ -633,7 +633,7 @@ Partial Public Class RemotePlay
 
 
             If TryCast(e.Node, DeviceNode).mcast <> "" Then
-                pressplay2(TryCast(e.Node, DeviceNode).mcast, TryCast(e.Node, DeviceNode).siteaddress, 0)
+                pressPlayButton(TryCast(e.Node, DeviceNode).mcast, TryCast(e.Node, DeviceNode).siteaddress, 0)
             End If
 
         End If
@@ -732,7 +732,7 @@ Partial Public Class RemotePlay
     ''' A Nothing label means the edit ended without a change, so nothing is checked. Blank labels
     ''' and labels containing @ . , ! are rejected, and the node is put back into edit mode.
     ''' </summary>
-    Private Sub treeView1_AfterLabelEdit(sender As Object, e As System.Windows.Forms.NodeLabelEditEventArgs) Handles TreeView2.AfterLabelEdit
+    Private Sub TreeView2_AfterLabelEdit(sender As Object, e As System.Windows.Forms.NodeLabelEditEventArgs) Handles TreeView2.AfterLabelEdit
 
         If e.Label IsNot Nothing Then
             If e.Label.Length > 0 Then

@@ -11,9 +11,9 @@ Namespace RemotePlaySpace
 Partial Public Class RemotePlay
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveUserSourcesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
-    Friend WithEvents VIewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AutoSave As System.Windows.Forms.Timer
     Friend WithEvents connect_status As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
@@ -62,7 +62,7 @@ Partial Public Class RemotePlay
     ''' </summary>
     Private Delegate Sub ChangeVisibilityDelegate(ByVal ctrl As System.Windows.Forms.Control, ByVal bool As Boolean)
     Private Delegate Sub DUpdateTreeView(ByVal tree As System.Windows.Forms.TreeView, ByVal term As LWTerminal)
-    Private Delegate Sub UpdateColor_delegate(ByVal contol As Object, ByVal color As System.Drawing.Color, ByVal text_ As String)
+    Private Delegate Sub UpdateColor_delegate(ByVal control As Object, ByVal color As System.Drawing.Color, ByVal text_ As String)
     Private Delegate Sub UpdateIconDelegate(ByVal ctrl As System.Windows.Forms.PictureBox, ByVal icon As System.Drawing.Image)
     Private Delegate Sub UpdateMenuTextDelegate(ByVal ctrl As System.Windows.Forms.MenuStrip, ByVal text As String, ByVal label As Integer)
     Private Delegate Sub UpdateMenuVisibilityDelegate(ByVal ctrl As System.Windows.Forms.MenuStrip, ByVal bool As Boolean, ByVal index As Integer)
@@ -144,7 +144,7 @@ End Class
 
 Public Class StreamingPlayBackState
 
-    Public Enum b
+    Public Enum PlayState
         Stopped
         Playing
         Buffering
@@ -154,12 +154,12 @@ Public Class StreamingPlayBackState
     ''' Left unset, this holds the enum's first member, Stopped, because it is the default value 0,
     ''' and no event has yet been raised.
     ''' </summary>
-    Private _state As b
-    Public Property State() As b
+    Private _state As PlayState
+    Public Property State() As PlayState
         Get
             Return _state
         End Get
-        Set(ByVal value As b)
+        Set(ByVal value As PlayState)
             _state = value
             ' The event fires on every assignment, even when the new value equals the current one,
             ' so handlers must tolerate repeated notifications of the same state.
@@ -170,7 +170,7 @@ Public Class StreamingPlayBackState
     ''' Because the event is Shared, handlers subscribe once for the whole type and hear state
     ''' changes from every instance alike; unsubscribing is needed to release a handler's target.
     ''' </summary>
-    Public Shared Event playStateChanged(ByVal value As b)
+    Public Shared Event playStateChanged(ByVal value As PlayState)
 End Class
 
 Public Class PresetButton

@@ -43,14 +43,14 @@ Partial Public Class RemotePlay
     Private endPoint As System.Net.IPEndPoint
     Private _decoder As FragLabs.Audio.Codecs.OpusDecoder
     Private connected As Boolean
-    Private UDP As Threading.Thread
-    Private TcpClient As Threading.Thread
+    Private udpThread As Threading.Thread
+    Private tcpThread As Threading.Thread
     Private clientobject As ClientServerObject
     Private _bytesReceived As ULong
     Private _startTime As DateTime
     Private packetcount As Integer
     Private ServerSourceCount As String
-    Private formheigt As Integer
+    Private formheight As Integer
 
     Friend WithEvents minimizebox1 As System.Windows.Forms.PictureBox
     Friend WithEvents closebox As System.Windows.Forms.PictureBox
@@ -58,9 +58,9 @@ Partial Public Class RemotePlay
     Friend WithEvents TreeView1 As DragAndDropTreeView
     Friend WithEvents CCMulti As CCContextMenu
     Friend WithEvents AddNewGroupToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem10 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PasteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CollapseAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExpandAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents UpdateDevice As CCContextMenu
@@ -106,7 +106,7 @@ Partial Public Class RemotePlay
         End If
     End Sub
 
-    Private Sub CutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem1.Click
+    Private Sub CutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CutToolStripMenuItem.Click
         For i As Integer = 0 To TreeView2.SelectedNodes.Count - 1
             ' Root nodes have no parent and are never cut.
             If TryCast(TreeView2.SelectedNodes(i), DeviceNode).Parent IsNot Nothing Then
@@ -119,7 +119,7 @@ Partial Public Class RemotePlay
         Next
 
     End Sub
-    Private Function isSeriable(ByVal obj As Object) As Boolean
+    Private Function isSerializable(ByVal obj As Object) As Boolean
         ' This is a trial serialization into memory only. On failure the user sees the exception
         ' text and False is returned.
         Dim f As New System.IO.MemoryStream
@@ -133,7 +133,7 @@ Partial Public Class RemotePlay
         End Try
     End Function
 
-    Private Sub PasteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem10.Click
+    Private Sub PasteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PasteToolStripMenuItem.Click
         Dim aNewParentNode As DeviceNode = CType(TryCast(TryCast(sender, ToolStripMenuItem).Owner, CCContextMenu).Devicenode, DeviceNode)
         ' Nodes are added under the node the context menu was opened on. After a press on empty
         ' space there is none, and the stored nodes wait for the next paste.
@@ -144,7 +144,7 @@ Partial Public Class RemotePlay
         ' The list is cleared so each stored clone is pasted only once.
         copycut.Clear()
     End Sub
-    Private Sub CopyToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem9.Click
+    Private Sub CopyToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CopyToolStripMenuItem.Click
         For Each aSelected As DeviceNode In TreeView2.SelectedNodes
             ' Clones are stored, so the selected originals stay in the tree.
             copycut.Add(CType(aSelected.Clone, DeviceNode))
@@ -207,7 +207,7 @@ Partial Public Class RemotePlay
     Private Sub livewiresourcenumber_KeyDown(sender As Object, e As KeyEventArgs) Handles livewiresourcenumber.KeyDown
         ' Key code 13 is Keys.Enter.
         If e.KeyCode = 13 Then 'if you press enter
-            pressplay2(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 0)
+            pressPlayButton(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 0)
         End If
     End Sub
 
@@ -224,17 +224,17 @@ Partial Public Class RemotePlay
         End If
         If e.Control = True Then
             If e.KeyCode = Keys.C Then
-                CopyToolStripMenuItem_Click(ToolStripMenuItem9, New EventArgs)
+                CopyToolStripMenuItem_Click(CopyToolStripMenuItem, New EventArgs)
             End If
         End If
         If e.Control = True Then
             If e.KeyCode = Keys.X Then
-                CutToolStripMenuItem_Click(ToolStripMenuItem1, New EventArgs)
+                CutToolStripMenuItem_Click(CutToolStripMenuItem, New EventArgs)
             End If
         End If
         If e.Control = True Then
             If e.KeyCode = Keys.V Then
-                PasteToolStripMenuItem_Click(ToolStripMenuItem10, New EventArgs)
+                PasteToolStripMenuItem_Click(PasteToolStripMenuItem, New EventArgs)
             End If
         End If
         If e.KeyCode = Keys.Delete Then
@@ -250,7 +250,7 @@ Partial Public Class RemotePlay
 
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem2.Click
+    Private Sub SaveUserSourcesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SaveUserSourcesToolStripMenuItem.Click
         config.ExportNodes(TreeView2, Me, "")
     End Sub
 
@@ -307,11 +307,11 @@ Partial Public Class RemotePlay
             Else
                 ' Without a live connection, this connects first using the typed source number and
                 ' server IP. It passes 1 as the last argument, where the play paths pass 0.
-                pressplay2(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 1)
+                pressPlayButton(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 1)
             End If
 
         Else
-            pressplay2(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 1)
+            pressPlayButton(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 1)
         End If
     End Sub
     Private Sub showBuffer()
@@ -374,10 +374,10 @@ Partial Public Class RemotePlay
     End Sub
 
     Private Sub updatesource_Click(sender As Object, e As EventArgs)
-        pressplay2(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 0)
+        pressPlayButton(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 0)
     End Sub
     Private Sub PresetButton1_Click(sender As Object, e As EventArgs) Handles PresetButton1.Click
-        pressplay2(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 0)
+        pressPlayButton(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 0)
     End Sub
     Private Sub LaunchBrowserToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LaunchBrowserToolStripMenuItem.Click
         Try
@@ -440,7 +440,7 @@ Partial Public Class RemotePlay
     Private Sub server_ip_KeyDown(sender As Object, e As KeyEventArgs) Handles server_ip.KeyDown
         serverIpEnterDown = (e.KeyValue = Keys.Enter)
         If e.KeyValue = Keys.Enter Then
-            pressplay2(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 0)
+            pressPlayButton(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 0)
             ' Closing the owner closes the connect dropdown with it once a connection is requested
             ' (under Mono, hiding the owner left the connect dropdown open, holding the keys).
             DirectCast(ConnectToServerToolStripMenuItem.Owner, ToolStripDropDown).Close()
@@ -450,10 +450,10 @@ Partial Public Class RemotePlay
         If Not serverIpEnterDown Then server_ip_KeyDown(sender, e)
         serverIpEnterDown = False
     End Sub
-    Private Sub serverlist3_Click(sender As Object, e As EventArgs) Handles _
+    Private Sub serverlist_Click(sender As Object, e As EventArgs) Handles _
             serverlist3.Click, serverlist2.Click, serverlist1.Click, serverlist4.Click, serverlist5.Click, serverlist6.Click
         ' The clicked server item's text is used as the server address.
-        pressplay2(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, TryCast(sender, ToolStripItem).Text, 0)
+        pressPlayButton(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, TryCast(sender, ToolStripItem).Text, 0)
         ConnectToServerToolStripMenuItem.Owner.Hide()
     End Sub
     Private Sub BasicToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BasicToolStripMenuItem.Click
@@ -477,7 +477,7 @@ Partial Public Class RemotePlay
         End If
     End Sub
 
-    Private Sub Button1_MouseDown(sender As Object, e As MouseEventArgs) Handles _
+    Private Sub Button_MouseDown(sender As Object, e As MouseEventArgs) Handles _
      Button1.MouseDown, Button3.MouseDown, Button2.MouseDown, Button4.MouseDown, Button5.MouseDown, Button6.MouseDown, Button7.MouseDown, Button8.MouseDown, Button9.MouseDown, Button10.MouseDown
         ' A plain click also goes through DoDragDrop, which returns once the button is released.
         ' So a click, or a finished drag, then plays the preset below.
@@ -495,7 +495,7 @@ Partial Public Class RemotePlay
             ' "And" evaluates both sides. This is harmless here because neither side dereferences
             ' anything.
             If Not buttonpress.mcast Is Nothing And Not buttonpress.SiteAddress Is Nothing Then
-                pressplay2(buttonpress.mcast, buttonpress.SiteAddress, 0)
+                pressPlayButton(buttonpress.mcast, buttonpress.SiteAddress, 0)
             End If
 
         End If
@@ -540,12 +540,12 @@ Partial Public Class RemotePlay
                     ' Value is set before playing. mcast is the dotted multicast address, which CInt
                     ' alone cannot read (the slip), so its livewire number is taken.
                     livewiresourcenumber.Value = CInt(Common.get_livewirenumber(moveNode(0).mcast)) ' sets value
-                    pressplay2(moveNode(0).mcast, moveNode(0).siteaddress, 0)
+                    pressPlayButton(moveNode(0).mcast, moveNode(0).siteaddress, 0)
                 End If
             ElseIf e.Data.GetDataPresent(GetType(PresetButton)) Then
                 Dim buttonpress As PresetButton = TryCast(e.Data.GetData(GetType(PresetButton)), PresetButton)
                 livewiresourcenumber.Value = CInt(Common.get_livewirenumber(buttonpress.mcast)) ' sets value
-                pressplay2(buttonpress.mcast, buttonpress.SiteAddress, 0)
+                pressPlayButton(buttonpress.mcast, buttonpress.SiteAddress, 0)
             End If
 
         Catch ex As Exception

@@ -15,7 +15,7 @@ Inherits Form
 
     Public WithEvents PlayBackState As New StreamingPlayBackState
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RemotePlay_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The UI helpers below marshal through Invoke or BeginInvoke when called from the network
         ' or audio threads. TcpAsyncvb still shows its MessageBox and calls Application.DoEvents on
@@ -105,20 +105,20 @@ Inherits Form
     ''' Runs on whichever thread set PlayBackState.State, so the status text goes through the
     ''' marshalling helper.
     ''' </summary>
-    Private Sub playstateChanged(ByVal state As StreamingPlayBackState.b) Handles PlayBackState.playStateChanged 'on status Change events
+    Private Sub playstateChanged(ByVal state As StreamingPlayBackState.PlayState) Handles PlayBackState.playStateChanged 'on status Change events
 
         Select Case state
 
-            Case b.Buffering
+            Case PlayState.Buffering
                 UpdateStatusText(StatusStrip1, "Buffering", "playing_status")
 
-            Case b.Paused
+            Case PlayState.Paused
                 UpdateStatusText(StatusStrip1, "Paused", "playing_status")
 
-            Case b.Playing
+            Case PlayState.Playing
                 UpdateStatusText(StatusStrip1, "Playing", "playing_status")
 
-            Case b.Stopped
+            Case PlayState.Stopped
                 UpdateStatusText(StatusStrip1, "Stopped", "playing_status")
 
         End Select
@@ -457,12 +457,12 @@ Inherits Form
         connected = True
 
         Dim state As ListenerThreadState = New ListenerThreadState(endPoint)
-        UDP = New Thread(New ParameterizedThreadStart(AddressOf ListenerThread))
-        UDP.Priority = ThreadPriority.Highest
-        UDP.Start(state)
+        udpThread = New Thread(New ParameterizedThreadStart(AddressOf ListenerThread))
+        udpThread.Priority = ThreadPriority.Highest
+        udpThread.Start(state)
 
         ' Setting State raises playStateChanged, which updates the status strip.
-        PlayBackState.State = b.Buffering
+        PlayBackState.State = PlayState.Buffering
         UpdateText(playlabelbutton, "PAUSE")
         UpdateIcon(playicon, My.Resources.glyphicons_175_pause_white)
 
@@ -534,7 +534,7 @@ Inherits Form
         Dim button As PresetButton = DirectCast(sender, PresetButton)
         ' A button that never received a drop has no addresses and does nothing when clicked.
         If button.sourceaddress IsNot Nothing And button.SiteAddress IsNot Nothing Then
-            pressplay2(button.mcast, button.SiteAddress, 0)
+            pressPlayButton(button.mcast, button.SiteAddress, 0)
         End If
     End Sub
     Private Sub Button_DragOver(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Button2.DragOver, Button3.DragOver, Button4.DragOver, Button5.DragOver, Button6.DragOver, Button7.DragOver, Button8.DragOver, Button9.DragOver, Button10.DragOver, Button1.DragOver
@@ -653,7 +653,7 @@ Inherits Form
         Return New StreamVolumeEventArgs With {.MaxSampleValues = CType(e.MaxSampleValues.Clone(), Single())}
     End Function
 
-    Public Sub UpdateColor(contol As Object, color As Color, text_ As String)
+    Public Sub UpdateColor(control As Object, color As Color, text_ As String)
 
         ' The thread test uses StatusStrip1 for whatever control is passed in. This holds because
         ' all of them belong to this form's thread.
@@ -661,10 +661,10 @@ Inherits Form
             Dim d As New UpdateColor_delegate(AddressOf UpdateColor) ' we want to update the color of our own form and in GUI thread
             ' BeginInvoke does not wait for the UI, so the audio thread is not blocked by meter
             ' text updates.
-            StatusStrip1.BeginInvoke(d, New Object() {contol, color, text_})
+            StatusStrip1.BeginInvoke(d, New Object() {control, color, text_})
         Else
-            contol.Forecolor = color
-            contol.text = text_
+            control.Forecolor = color
+            control.text = text_
         End If
     End Sub
     ''' <summary>
@@ -680,9 +680,9 @@ Inherits Form
             ' still decoded, so the output and the decoder are released once the thread has ended.
             udpListener.Close()
             udpListener = Nothing
-            UDP.Join()
+            udpThread.Join()
         End If
-        PlayBackState.State = b.Stopped
+        PlayBackState.State = PlayState.Stopped
         If _waveOut IsNot Nothing Then
             _waveOut.Stop()
             _waveOut.Dispose()
