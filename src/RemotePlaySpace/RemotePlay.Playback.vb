@@ -431,9 +431,9 @@ Partial Public Class RemotePlay
     End Sub
 
     Private Sub stopbutton_MouseHover(sender As Object, e As System.EventArgs) Handles stopbutton.MouseHover, stopicon.MouseHover, stopbuttonlabel.MouseHover
-        stopbutton.BackColor = Color.FromArgb(208, ICON_CHANGE_CLOSE, 44)
-        stopbuttonlabel.BackColor = Color.FromArgb(208, ICON_CHANGE_CLOSE, 44)
-        stopicon.BackColor = Color.FromArgb(208, ICON_CHANGE_CLOSE, 44)
+        stopbutton.BackColor = Color.FromArgb(208, 48, 44)
+        stopbuttonlabel.BackColor = Color.FromArgb(208, 48, 44)
+        stopicon.BackColor = Color.FromArgb(208, 48, 44)
     End Sub
 
     Private Sub stopbutton_MouseLeave(sender As Object, e As System.EventArgs) Handles stopbutton.MouseLeave, stopicon.MouseLeave, stopbuttonlabel.MouseLeave
@@ -443,9 +443,9 @@ Partial Public Class RemotePlay
     End Sub
 
     Private Sub stopbutton_MouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles stopbutton.MouseUp
-        stopbutton.BackColor = Color.FromArgb(208, ICON_CHANGE_CLOSE, 44)
-        stopbuttonlabel.BackColor = Color.FromArgb(208, ICON_CHANGE_CLOSE, 44)
-        stopicon.BackColor = Color.FromArgb(208, ICON_CHANGE_CLOSE, 44)
+        stopbutton.BackColor = Color.FromArgb(208, 48, 44)
+        stopbuttonlabel.BackColor = Color.FromArgb(208, 48, 44)
+        stopicon.BackColor = Color.FromArgb(208, 48, 44)
     End Sub
 
     ''' <summary>

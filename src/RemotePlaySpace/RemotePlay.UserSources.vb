@@ -205,8 +205,7 @@ Partial Public Class RemotePlay
     End Sub
 
     Private Sub livewiresourcenumber_KeyDown(sender As Object, e As KeyEventArgs) Handles livewiresourcenumber.KeyDown
-        ' Key code 13 is Keys.Enter.
-        If e.KeyCode = 13 Then 'if you press enter
+        If e.KeyCode = Keys.Enter Then 'if you press enter
             pressPlayButton(Common.ToLivewireAddress(CInt(livewiresourcenumber.Value), tosource.Checked).ToString, server_ip.Text, 0)
         End If
     End Sub
