@@ -40,7 +40,6 @@ Public Class Common
         Dim div, remainder As Integer
         remainder = axianum Mod 256
         div = axianum \ 256
-        div = CInt(Val(div))
         If backfeed Then
             Return IPAddress.Parse("239.193." & div & "." & remainder)
         End If

@@ -109,7 +109,6 @@ Public Class TcpAsyncvb
             End Try
 
             'Create the end point 
-            Dim ipEnd As New IPEndPoint(IpAddress, My.Settings.controlserverport)
             Dim callBack As New AsyncCallback(AddressOf OnConnect)
             Me.clientSocket.BeginConnect(IpAddress, My.Settings.controlserverport, callBack, Me._connectmode)
         Catch ex As Exception
@@ -142,10 +141,7 @@ Public Class TcpAsyncvb
                 ' piece may be a fragment that parseMessages holds back.
                 Dim strmsgs() As String = Split(Text.Encoding.UTF8.GetString(Me.byteData, 0, iReceivedCount), vbCrLf)
 
-                Dim m_xmld As XmlDocument
-                m_xmld = Nothing
-
-                m_xmld = New XmlDocument()
+                Dim m_xmld As New XmlDocument()
 
                 'Load in the received string into an xml document
                 ' A line that fails to parse is passed over; the lines after it are still read.
@@ -323,7 +319,7 @@ Public Class TcpAsyncvb
                 Me.SendMessage("<CMD><BITRATE>" + (CDbl(My.Settings.bitrate) * 1000).ToString + "</BITRATE></CMD>" + vbCrLf)
                 Me.SendMessage("<CMD><FEC>" + If(My.Settings.fec, "1", "0") + "</FEC></CMD>" + vbCrLf)
                 Me.SendMessage("<CMD><USER>" + Common.GetUserName() + "</USER></CMD>" + vbCrLf)
-                If TryCast(ar.AsyncState, ConnectMode).mode = 1 Then
+                If cm.mode = 1 Then
                     Me.SendMessage("<CMD><ADVDUPDATE></ADVDUPDATE></CMD>" + vbCrLf)
                 End If
 
@@ -357,7 +353,7 @@ Public Class TcpAsyncvb
             Me.clientSocket.EndSend(ar)
         Catch ex As ObjectDisposedException
         Catch ex As Exception
-            MessageBox.Show(ex.Message, Convert.ToString("RemotePlayClient: ") + strName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "RemotePlayClient: " + strName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

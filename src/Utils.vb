@@ -30,7 +30,7 @@ Public Class Utils
     Public Shared Function GetIp(address As Integer) As String
         ' BitConverter follows machine byte order, so on little-endian machines &H0100007F becomes
         ' 127.0.0.1.
-        Return New IPAddress(BitConverter.GetBytes(address).ToArray()).ToString()
+        Return New IPAddress(BitConverter.GetBytes(address)).ToString()
     End Function
 
     'Form
@@ -100,7 +100,6 @@ Public Class Utils
         second_byte = CStr(num Mod 256)
         first_byte = CStr(num \ 256)
 
-        first_byte = CStr(Math.Round(Val(first_byte)))
 
         ' Any other backfeed text gives an empty address.
         If backfeed = "To Source" Then

@@ -20,7 +20,6 @@ Public Class config
             Dim xd As New XmlDocument()
             ' No external resources such as DTDs are fetched while the file is parsed.
             xd.XmlResolver = Nothing
-            Dim exis As String = CStr(False)
             xd.Load(openlocation)
             Dim nl As XmlNodeList = xd.SelectNodes("/nodes/node")
             For Each node As XmlNode In nl
@@ -31,11 +30,11 @@ Public Class config
                 ' "+" binds tighter than "&", so a.ToString + 1 is added as a number: a = 0 gives
                 ' "Button1". The buttons are looked up inside the form's fifth control.
                 Dim pb As PresetButton = form.Controls(4).Controls("Button" & a.ToString + 1)
-                pb.Text = CStr(nl(a).Attributes.ItemOf("text").Value)
-                pb.sourcename = CStr(nl(a).Attributes.ItemOf("sourcename").Value)
-                pb.sourceaddress = CStr(nl(a).Attributes.ItemOf("sourceaddress").Value)
-                pb.mcast = CStr(nl(a).Attributes.ItemOf("mcast").Value)
-                pb.SiteAddress = CStr(nl(a).Attributes.ItemOf("site").Value)
+                pb.Text = nl(a).Attributes.ItemOf("text").Value
+                pb.sourcename = nl(a).Attributes.ItemOf("sourcename").Value
+                pb.sourceaddress = nl(a).Attributes.ItemOf("sourceaddress").Value
+                pb.mcast = nl(a).Attributes.ItemOf("mcast").Value
+                pb.SiteAddress = nl(a).Attributes.ItemOf("site").Value
             Next
         Catch ex As Exception
         End Try
@@ -53,10 +52,10 @@ Public Class config
             ' A missing attribute throws here. Fields already set keep their values, and the node
             ' is still added.
             Try
-                chd.sourceaddress = childnode.Attributes.ItemOf("sourceaddress").Value.ToString
-                chd.sourcename = childnode.Attributes.ItemOf("sourcename").Value.ToString
-                chd.siteaddress = childnode.Attributes.ItemOf("site").Value.ToString
-                chd.termid = childnode.Attributes.ItemOf("termid").Value.ToString
+                chd.sourceaddress = childnode.Attributes.ItemOf("sourceaddress").Value
+                chd.sourcename = childnode.Attributes.ItemOf("sourcename").Value
+                chd.siteaddress = childnode.Attributes.ItemOf("site").Value
+                chd.termid = childnode.Attributes.ItemOf("termid").Value
                 If chd.sourceaddress <> "" And chd.sourcename <> "" Then
                     ' Without a stored mcast, the value is derived from sourceaddress. A source
                     ' name containing "To:" passes True.

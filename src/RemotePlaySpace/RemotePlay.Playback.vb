@@ -274,15 +274,15 @@ Partial Public Class RemotePlay
                 _waveOut.Init(volumeProvider)
                 progressBarBuffer.Maximum = _playBuffer.BufferDuration.TotalMilliseconds
             ElseIf _playBuffer IsNot Nothing Then
-                ' temp is in milliseconds. A Playing stream whose buffer falls below 0.4 pauses
-                ' output and returns to Buffering, but only when requireminbuffer is set.
-                Dim temp As Double = _playBuffer.BufferedDuration.TotalMilliseconds
-                progressBarBuffer.Value = temp
+                ' bufferedMs is in milliseconds. A Playing stream whose buffer falls below 0.4
+                ' pauses output and returns to Buffering, but only when requireminbuffer is set.
+                Dim bufferedMs As Double = _playBuffer.BufferedDuration.TotalMilliseconds
+                progressBarBuffer.Value = bufferedMs
                 buffersize.Text = _playBuffer.BufferedDuration.TotalSeconds & " s"
-                If (temp < 0.4 AndAlso PlayBackState.State = StreamingPlayBackState.PlayState.Playing) And My.Settings.requireminbuffer = True Then
+                If (bufferedMs < 0.4 AndAlso PlayBackState.State = StreamingPlayBackState.PlayState.Playing) And My.Settings.requireminbuffer = True Then
                     PlayBackState.State = StreamingPlayBackState.PlayState.Buffering
                     _waveOut.Pause()
-                ElseIf (temp > My.Settings.minbuffer Or My.Settings.requireminbuffer = False) AndAlso PlayBackState.State = StreamingPlayBackState.PlayState.Buffering Then
+                ElseIf (bufferedMs > My.Settings.minbuffer Or My.Settings.requireminbuffer = False) AndAlso PlayBackState.State = StreamingPlayBackState.PlayState.Buffering Then
                     _waveOut.Play()
                     PlayBackState.State = StreamingPlayBackState.PlayState.Playing
 

@@ -109,7 +109,7 @@ Partial Public Class RemotePlay
     Private Sub CutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CutToolStripMenuItem.Click
         For i As Integer = 0 To TreeView2.SelectedNodes.Count - 1
             ' Root nodes have no parent and are never cut.
-            If TryCast(TreeView2.SelectedNodes(i), DeviceNode).Parent IsNot Nothing Then
+            If TreeView2.SelectedNodes(i).Parent IsNot Nothing Then
                 ' A clone is stored before the node is removed, so Paste inserts the copy and not
                 ' the removed node.
                 copycut.Add(TreeView2.SelectedNodes(i).Clone)
@@ -157,7 +157,7 @@ Partial Public Class RemotePlay
             ' removed.
             If MessageBox.Show("Are you sure you want to delete selected nodes?", "Are You Sure?", MessageBoxButtons.YesNoCancel) = Windows.Forms.DialogResult.Yes Then
                 For i As Integer = 0 To TreeView2.SelectedNodes.Count - 1
-                    If TryCast(TreeView2.SelectedNodes(i), DeviceNode).Parent IsNot Nothing Then
+                    If TreeView2.SelectedNodes(i).Parent IsNot Nothing Then
                         TreeView2.SelectedNodes(i).Remove()
                     End If
                 Next
@@ -165,7 +165,7 @@ Partial Public Class RemotePlay
         Else
             If MessageBox.Show("Are you sure you want to delete selected node?", "Are You Sure?", MessageBoxButtons.YesNoCancel) = Windows.Forms.DialogResult.Yes Then
                 For i As Integer = 0 To TreeView2.SelectedNodes.Count - 1
-                    If TryCast(TreeView2.SelectedNodes(i), DeviceNode).Parent IsNot Nothing Then
+                    If TreeView2.SelectedNodes(i).Parent IsNot Nothing Then
                         TreeView2.SelectedNodes(i).Remove()
                     End If
                 Next
@@ -490,11 +490,10 @@ Partial Public Class RemotePlay
             ' completed (usually in a DragDrop event handler further below this procedure)!
             preset_button.DoDragDrop(preset_button, DragDropEffects.Copy Or DragDropEffects.Move)
 
-            Dim buttonpress As PresetButton = DirectCast(sender, PresetButton)
             ' "And" evaluates both sides. This is harmless here because neither side dereferences
             ' anything.
-            If Not buttonpress.mcast Is Nothing And Not buttonpress.SiteAddress Is Nothing Then
-                pressPlayButton(buttonpress.mcast, buttonpress.SiteAddress, 0)
+            If Not preset_button.mcast Is Nothing And Not preset_button.SiteAddress Is Nothing Then
+                pressPlayButton(preset_button.mcast, preset_button.SiteAddress, 0)
             End If
 
         End If

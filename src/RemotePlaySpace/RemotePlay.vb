@@ -248,7 +248,7 @@ Inherits Form
                     Dim source As DeviceNode = New DeviceNode With {
                         .Name = Utils.get_livewirenumber(term.sources(i).Address),
                         .Text = Utils.get_livewirenumber(term.sources(i).Address),
-                        .deviceaddress = term.Address.ToString,
+                        .deviceaddress = term.Address,
                         .devicename = term.Name,
                         .sourceaddress = Utils.get_livewirenumber(term.sources(i).Address),
                         .mcast = term.sources(i).Address,
@@ -260,7 +260,7 @@ Inherits Form
                     Dim srctype As DeviceNode = New DeviceNode With {
                         .Name = term.sources(i).StreamType,
                         .Text = Utils.getStreamType(term.sources(i).StreamType),
-                        .deviceaddress = term.Address.ToString,
+                        .deviceaddress = term.Address,
                         .devicename = term.Name,
                         .sourceaddress = Utils.get_livewirenumber(term.sources(i).Address),
                         .mcast = term.sources(i).Address,
@@ -272,7 +272,7 @@ Inherits Form
                     Dim channel As DeviceNode = New DeviceNode With {
                         .Name = Utils.get_livewirenumber(term.sources(i).Address),
                         .Text = term.sources(i).Name,
-                        .deviceaddress = term.Address.ToString,
+                        .deviceaddress = term.Address,
                         .devicename = term.Name,
                         .sourceaddress = Utils.get_livewirenumber(term.sources(i).Address),
                         .mcast = term.sources(i).Address,
@@ -286,7 +286,7 @@ Inherits Form
                     Dim containertype As DeviceNode = New DeviceNode With {
                         .Name = term.sources(i).StreamType,
                         .Text = "Source",
-                        .deviceaddress = term.Address.ToString,
+                        .deviceaddress = term.Address,
                         .devicename = term.Name,
                         .sourceaddress = Utils.get_livewirenumber(term.sources(i).Address),
                         .mcast = term.sources(i).Address,
@@ -298,7 +298,7 @@ Inherits Form
                     Dim containerfinal As DeviceNode = New DeviceNode With {
                         .Name = term.sources(i).StreamType,
                         .Text = "Stream",
-                        .deviceaddress = term.Address.ToString,
+                        .deviceaddress = term.Address,
                         .devicename = term.Name,
                         .sourceaddress = Utils.get_livewirenumber(term.sources(i).Address),
                         .mcast = term.sources(i).Address,
@@ -337,7 +337,7 @@ Inherits Form
                         Dim source As DeviceNode = New DeviceNode With {
                             .Name = Utils.get_livewirenumber(term.sources(i).Address),
                             .Text = Utils.get_livewirenumber(term.sources(i).Address),
-                            .deviceaddress = term.Address.ToString,
+                            .deviceaddress = term.Address,
                             .devicename = term.Name,
                             .sourceaddress = Utils.get_livewirenumber(term.sources(i).Address),
                             .mcast = term.sources(i).Address,
@@ -349,7 +349,7 @@ Inherits Form
                         Dim srctype As DeviceNode = New DeviceNode With {
                             .Name = term.sources(i).StreamType,
                             .Text = Utils.getStreamType(term.sources(i).StreamType),
-                            .deviceaddress = term.Address.ToString,
+                            .deviceaddress = term.Address,
                             .devicename = term.Name,
                             .sourceaddress = Utils.get_livewirenumber(term.sources(i).Address),
                             .mcast = term.sources(i).Address,
@@ -361,7 +361,7 @@ Inherits Form
                         Dim channel As DeviceNode = New DeviceNode With {
                             .Name = Utils.get_livewirenumber(term.sources(i).Address),
                             .Text = term.sources(i).Name,
-                            .deviceaddress = term.Address.ToString,
+                            .deviceaddress = term.Address,
                             .devicename = term.Name,
                             .sourceaddress = Utils.get_livewirenumber(term.sources(i).Address),
                             .mcast = term.sources(i).Address,
@@ -375,7 +375,7 @@ Inherits Form
                         Dim containertype As DeviceNode = New DeviceNode With {
                             .Name = term.sources(i).StreamType,
                             .Text = "Source",
-                            .deviceaddress = term.Address.ToString,
+                            .deviceaddress = term.Address,
                             .devicename = term.Name,
                             .sourceaddress = Utils.get_livewirenumber(term.sources(i).Address),
                             .mcast = term.sources(i).Address,
@@ -387,7 +387,7 @@ Inherits Form
                         Dim containerfinal As DeviceNode = New DeviceNode With {
                             .Name = term.sources(i).StreamType,
                             .Text = "Stream",
-                            .deviceaddress = term.Address.ToString,
+                            .deviceaddress = term.Address,
                             .devicename = term.Name,
                             .sourceaddress = Utils.get_livewirenumber(term.sources(i).Address),
                             .mcast = term.sources(i).Address,
@@ -493,7 +493,7 @@ Inherits Form
             ' and site address.
             If e.Data.GetDataPresent(GetType(List(Of DeviceNode))) Then
 
-                Dim droplist As List(Of DeviceNode) = (TryCast(e.Data.GetData(GetType(List(Of DeviceNode))), List(Of DeviceNode)))
+                Dim droplist As List(Of DeviceNode) = TryCast(e.Data.GetData(GetType(List(Of DeviceNode))), List(Of DeviceNode))
                 If droplist(0).sourcename IsNot Nothing And droplist(0).sourceaddress IsNot Nothing And droplist(0).sourceaddress <> "" And droplist(0).siteaddress IsNot Nothing Then
                     button.ButtonText = droplist(0).Text
                     button.sourceaddress = droplist(0).sourceaddress
@@ -503,17 +503,17 @@ Inherits Form
 
             ElseIf e.Data.GetDataPresent(GetType(PresetButton)) Then
 
-                Dim dropbutton As PresetButton = (TryCast(e.Data.GetData(GetType(PresetButton)), PresetButton))
+                Dim dropbutton As PresetButton = TryCast(e.Data.GetData(GetType(PresetButton)), PresetButton)
                 button.ButtonText = dropbutton.ButtonText
                 button.sourceaddress = dropbutton.sourceaddress
                 button.SiteAddress = dropbutton.SiteAddress
                 button.mcast = dropbutton.mcast
             ElseIf e.Data.GetDataPresent(GetType(NumericUpDown)) Then
 
-                Dim dropbutton As NumericUpDown = (TryCast(e.Data.GetData(GetType(NumericUpDown)), NumericUpDown))
+                Dim dropbutton As NumericUpDown = TryCast(e.Data.GetData(GetType(NumericUpDown)), NumericUpDown)
                 ' The multicast address is worked out from the number and the tosource checkbox,
                 ' both here and again from the dialog's result below.
-                Dim input As rename = New rename("", dropbutton.Value.ToString, Common.ToLivewireAddress(CInt(dropbutton.Value.ToString), tosource.Checked).ToString)
+                Dim input As rename = New rename("", dropbutton.Value.ToString, Common.ToLivewireAddress(CInt(dropbutton.Value), tosource.Checked).ToString)
                 If input.ShowDialog = DialogResult.OK Then
                     button.sourceaddress = input.PresetSource
                     button.sourcename = input.PresetName
@@ -541,7 +541,7 @@ Inherits Form
         Try
             If e.Data.GetDataPresent(GetType(List(Of DeviceNode))) Then
 
-                Dim droplist As List(Of DeviceNode) = (TryCast(e.Data.GetData(GetType(List(Of DeviceNode))), List(Of DeviceNode)))
+                Dim droplist As List(Of DeviceNode) = TryCast(e.Data.GetData(GetType(List(Of DeviceNode))), List(Of DeviceNode))
                 If droplist.Count > 0 Then
                     If droplist(0).sourcename IsNot Nothing And droplist(0).sourceaddress IsNot Nothing And droplist(0).siteaddress IsNot Nothing Then
                         e.Effect = DragDropEffects.Copy
@@ -620,8 +620,6 @@ Inherits Form
         End If
 
         Dim percent As Double = ((db - db_low) / (db_high - db_low))
-        Dim width_ = Me.Width - 2
-        Dim height_ = Me.Height - 2
 
         ' Bar and label are late-bound Objects, so any control with a Value property, or a
         ' ForeColor and Text, fits.
