@@ -57,7 +57,7 @@ Public Class EditNodeIcon
         showsourcelabel.Text = msg
     End Sub
 
-    Private Sub showuserbutton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles showsourcebutton.Click, showsourcelabel.Click
+    Private Sub showsourcebutton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles showsourcebutton.Click, showsourcelabel.Click
         If ListView1.SelectedItems.Count = 0 Then Return
         ' ImageIndex equals the position in imglist because Load assigns it from the loop counter.
         node = ListView1.SelectedItems(0).ImageIndex
@@ -90,7 +90,7 @@ Public Class EditNodeIcon
         Me.Close()
     End Sub
 
-    Private Sub AddNewNode_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown, Label1.MouseDown, RectangleShape1.MouseDown
+    Private Sub EditNodeIcon_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown, Label1.MouseDown, RectangleShape1.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' The pressed control holds mouse capture; releasing it lets the system move loop
             ' start.

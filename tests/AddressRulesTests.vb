@@ -1,6 +1,6 @@
 Imports RemotePlayClient
 
-''' <summary>The Livewire number and address rules the play, tree and preset jobs rest on.</summary>
+''' <summary>The Livewire number and address rules that playing, the server tree and the presets rest on.</summary>
 Public Class AddressRulesTests
 
     <Fact>

@@ -536,7 +536,7 @@ Partial Public Class RemotePlay
                 ' mcast and site address are all set.
                 If moveNode(0).sourcename IsNot Nothing And moveNode(0).mcast IsNot Nothing And moveNode(0).siteaddress IsNot Nothing Then
                     ' Value is set before playing. mcast is the dotted multicast address, which CInt
-                    ' alone cannot read (the slip), so its livewire number is taken.
+                    ' alone cannot read, so its livewire number is taken.
                     livewiresourcenumber.Value = CInt(Common.get_livewirenumber(moveNode(0).mcast)) ' sets value
                     pressPlayButton(moveNode(0).mcast, moveNode(0).siteaddress, 0)
                 End If
