@@ -46,10 +46,10 @@ Public Class TcpAsyncvb
     ''' Shared events reach handlers from every instance.
     ''' </summary>
     Public Shared Event UpdateTermList(term As LWTerminal)
-    Public Shared Event UpdateSourceList(src As LWSource, termid As LWTerminal)
-    Public Shared Event RemoveSourceList(src As LWSource, termid As LWTerminal)
+    Public Shared Event UpdateSourceList(src As LWSource, term As LWTerminal)
+    Public Shared Event RemoveSourceList(src As LWSource, term As LWTerminal)
     Public Shared Event UpdateCurrentSource(str As String, type As Integer)
-    Public Shared Event SourceCount(term As String)
+    Public Shared Event SourceCount(count As String)
 
     Public Event FailedConnect As EventHandler
 
@@ -295,9 +295,9 @@ Public Class TcpAsyncvb
 
     End Function
 
-    Public Sub SetupReceiveCallback(sock As ConnectMode)
+    Public Sub SetupReceiveCallback(cm As ConnectMode)
         Try
-            sock.sock.BeginReceive(Me.byteData, 0, Me.byteData.Length, SocketFlags.None, New AsyncCallback(AddressOf OnReceivedData), Me._connectmode)
+            cm.sock.BeginReceive(Me.byteData, 0, Me.byteData.Length, SocketFlags.None, New AsyncCallback(AddressOf OnReceivedData), Me._connectmode)
         Catch ex As Exception
         End Try
     End Sub

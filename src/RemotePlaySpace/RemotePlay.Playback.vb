@@ -614,7 +614,7 @@ Partial Public Class RemotePlay
 
     End Sub
 
-    Private Sub TreeView2_NodeMouseClick_1(sender As System.Object, e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeView2.NodeMouseClick
+    Private Sub TreeView2_NodeMouseClick(sender As System.Object, e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeView2.NodeMouseClick
         If e.Button = Windows.Forms.MouseButtons.Right Then
             CCMulti.Devicenode = TreeView2.GetNodeAt(New Point(e.X, e.Y))
 

@@ -436,8 +436,8 @@ Inherits Form
     ''' Only the terminal is used. UpdateTreeView skips sources already present, so repeated calls
     ''' for the same terminal add nothing twice.
     ''' </summary>
-    Private Sub ListUpdateSource(ByVal term As LWSource, termid As LWTerminal)
-        UpdateTreeView(TreeView1, termid)
+    Private Sub ListUpdateSource(ByVal src As LWSource, term As LWTerminal)
+        UpdateTreeView(TreeView1, term)
 
     End Sub
     Private Sub StartDecoding()
