@@ -472,14 +472,6 @@ Inherits Form
     End Sub
 
     ''' <summary>
-    ''' Assigns and returns the value so an assignment can be used inside an expression.
-    ''' </summary>
-    Private Shared Function InlineAssignHelper(Of T)(ByRef target As T, ByVal value As T) As T
-        target = value
-        Return value
-    End Function
-
-    ''' <summary>
     ''' Accepts three payloads: a tree selection (only its first node is used), another preset
     ''' button (copied as is), or a number from the NumericUpDown, which opens the rename dialog.
     ''' </summary>
