@@ -322,12 +322,12 @@ Public Class PlaybackTests
                 preset.PerformClick()
                 Assert.True(Pump(Function() server.Lines.Contains("<CMD><LW>239.193.1.45</LW></CMD>")), String.Join("|", server.Lines))
 
-                ' Cleared, it holds no source: a click while playing only pauses.
+                ' Cleared, it holds no source: a click while playing does nothing.
                 Assert.True(Pump(Function() GetField(form, "_waveOut") IsNot Nothing))
                 form.ClearPresetToolStripMenuItem.PerformClick()
                 Dim sent = server.Lines.Count
                 preset.PerformClick()
-                Assert.Equal("PLAY", form.playlabelbutton.Text)
+                Assert.Equal("PAUSE", form.playlabelbutton.Text)
                 Pump(Function() False, 300)
                 Assert.Equal(sent, server.Lines.Count)
             Finally

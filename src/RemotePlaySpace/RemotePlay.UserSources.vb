@@ -492,7 +492,7 @@ Partial Public Class RemotePlay
 
             ' "And" evaluates both sides. This is harmless here because neither side dereferences
             ' anything.
-            If Not preset_button.mcast Is Nothing And Not preset_button.SiteAddress Is Nothing Then
+            If Not String.IsNullOrEmpty(preset_button.mcast) And Not preset_button.SiteAddress Is Nothing Then
                 pressPlayButton(preset_button.mcast, preset_button.SiteAddress, 0)
             End If
 

@@ -525,7 +525,7 @@ Inherits Form
     Private Sub presetpush(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click, Button3.Click, Button4.Click, Button5.Click, Button6.Click, Button7.Click, Button8.Click, Button9.Click, Button10.Click, Button1.Click
         Dim button As PresetButton = DirectCast(sender, PresetButton)
         ' A button that never received a drop has no addresses and does nothing when clicked.
-        If button.sourceaddress IsNot Nothing And button.SiteAddress IsNot Nothing Then
+        If Not String.IsNullOrEmpty(button.sourceaddress) And button.SiteAddress IsNot Nothing Then
             pressPlayButton(button.mcast, button.SiteAddress, 0)
         End If
     End Sub
